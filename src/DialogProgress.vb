@@ -36,7 +36,7 @@ Public Class DialogProgress
     End Sub
 
     Private Sub DevLog_Completed(ByVal sender As Object, ByVal e As CollectControl.CompletedEventArgs) Handles DevLog.Completed
-        LogEntry(Level.Info, String.Format("Complete({0})", e.Code.ToString), "DialogProgress.DevLog_Completed")
+        LogEntry(Level.INF, String.Format("Complete({0})", e.Code.ToString), "DialogProgress.DevLog_Completed")
         Select Case e.Code
             Case CollectControl.Process.Returned, CollectControl.Process.Log,
                  CollectControl.Process.LogAll

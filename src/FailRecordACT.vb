@@ -867,7 +867,7 @@ Public Class FailRecordACT
         CUVersions = New List(Of Tuple(Of String, String))
         ' Only node types listed in AppInfo.NodeTypes get a version entry, in that collection's
         ' order. An ACT key other than 0, 5, 6 or 7 is skipped.
-        For Each val In ModuleCommon.AppInfo.NodeTypes
+        For Each val As KeyValuePair(Of Integer, Tuple(Of String, String, Integer)) In ModuleCommon.AppInfo.NodeTypes
             If val.Value.Item1 = "ACT" Then
                 Select Case val.Key
                     Case 0 'ACT-CU1
@@ -902,7 +902,7 @@ Public Class FailRecordACT
 
         Versions = New List(Of Tuple(Of String, String))
         ' Only RC keys 1-4 get an entry. Any other RC key is skipped.
-        For Each val In ModuleCommon.AppInfo.NodeTypes
+        For Each val As KeyValuePair(Of Integer, Tuple(Of String, String, Integer)) In ModuleCommon.AppInfo.NodeTypes
             If val.Value.Item1 = "RC" Then
                 Select Case val.Key
                     Case 1 'NODE-U1
@@ -999,7 +999,7 @@ Public Class FailRecordACT
         _ConfigSetting.Add(4, RecData(13))
 
         CUVersions = New List(Of Tuple(Of String, String))
-        For Each val In ModuleCommon.AppInfo.NodeTypes
+        For Each val As KeyValuePair(Of Integer, Tuple(Of String, String, Integer)) In ModuleCommon.AppInfo.NodeTypes
             If val.Value.Item1 = "ACT" Then
                 Select Case val.Key
                     Case 0 'ACT-CU1
@@ -1031,7 +1031,7 @@ Public Class FailRecordACT
         Next
 
         Versions = New List(Of Tuple(Of String, String))
-        For Each val In ModuleCommon.AppInfo.NodeTypes
+        For Each val As KeyValuePair(Of Integer, Tuple(Of String, String, Integer)) In ModuleCommon.AppInfo.NodeTypes
             If val.Value.Item1 = "RC" Then
                 Select Case val.Key
                     Case 1 'NODE-U1

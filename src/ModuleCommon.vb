@@ -11,6 +11,12 @@ Public Module ModuleCommon
         INF   ' インフォメーションレベル
         [ERR]  ' エラーレベル
     End Enum
+    Public Enum RetCode
+        Normal = 0
+        ErrFileRead = 2
+        ErrSysCode = 3
+        ErrFileWrite = 2
+    End Enum
 
     Public AppInfo As New ApplicationConfig '共通アプリケーション定義
     Public SettingInfo As New ConfigSetting  'Config設定 Sheet Setting

@@ -1284,6 +1284,15 @@ Namespace My.Resources
         End Property
         
         '''<summary>
+        '''  查找类似 The port could not be opened. Please select the port. の本地化字符串。
+        '''</summary>
+        Friend Shared ReadOnly Property T_PortSelect() As String
+            Get
+                Return ResourceManager.GetString("T_PortSelect", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  查找类似 QR CODE の本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property T_QRCode() As String
