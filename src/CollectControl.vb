@@ -260,8 +260,9 @@ Public Class CollectControl
         ElseIf Me.ExecProcess = Process.Log Then
             'Set Log nodes.
             Dim CHid As String
-            ' ExecCH 0, 5, 6 and 7 select an ACT channel, and 1 to 4 select an RC channel.
-            ' Only the first matching node is taken. Any other value leaves NodeCount at 0.
+            ' ExecCH 0, 5, 6 and 7 select an ACT channel, 1 to 4 select an RC channel and a
+            ' negative value every RC node, as LogAll. For one channel only the first matching
+            ' node is taken. Any other value leaves NodeCount at 0.
             If {0, 5, 6, 7}.Contains(Me.ExecCH) Then 'ACT
                 Select Case Me.ExecCH
                     Case 0 : CHid = "PORT"
@@ -276,7 +277,7 @@ Public Class CollectControl
                     End If
                 Next
                 Me.NodeCount = Me._ExecNodesCU.Count
-            ElseIf {1, 2, 3, 4}.Contains(Me.ExecCH) Then 'RC
+            ElseIf Me.ExecCH < 0 Or {1, 2, 3, 4}.Contains(Me.ExecCH) Then 'RC
                 Select Case Me.ExecCH
                     Case 1 : CHid = "CH1"
                     Case 2 : CHid = "CH2"
@@ -284,9 +285,9 @@ Public Class CollectControl
                     Case Else : CHid = "CH4"
                 End Select
                 For Each p In ModuleCommon.AppInfo.NodeTypes
-                    If p.Value.Item1 = "RC" And p.Value.Item2 = CHid Then
+                    If p.Value.Item1 = "RC" And (p.Value.Item2 = CHid Or Me.ExecCH < 0) Then
                         Me._ExecNodesCH.Add(p.Value.Item3)
-                        Exit For
+                        If Me.ExecCH >= 0 Then Exit For
                     End If
                 Next
                 Me.NodeCount = Me._ExecNodesCH.Count
@@ -995,6 +996,7 @@ Public Class CollectControl
                         numSend(4) = Me._ExecNodesCH(Me._ExecIndex)
                         numSend(5) = 0 '--- Option.
                         dataLength = 5
+                        If Me.ExecCH < 0 Then Me._ExecIndex += 1
                     End If
 
                 Case Process.Returned
