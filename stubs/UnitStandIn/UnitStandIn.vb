@@ -3,15 +3,14 @@
 ''' the frames that CollectControl.SendCommand writes (command, length low/high, data, checksum
 ''' = low byte of the sum of the length bytes and the data) from a small state given at start.
 ''' Options: -port PATH (required), -system CODE (5), -records FILE.dat (256-byte rows, each a
-''' whole F1/F2 frame; byte 6 the node code), -ini FILE (its [Node Settings] map the node numbers
-''' of requests to node codes; without it number = code), -node CODE (connected node, 0),
-''' -delay MS (pause before each log frame, 0), -state FILE (state written after each change).
+''' whole F1/F2 frame; byte 6 the node code, which is also the node number that requests name),
+''' -node CODE (connected node, 0), -delay MS (pause before each log frame, 0),
+''' -state FILE (system, memory bytes, serial code and record count, written after each change).
 ''' </summary>
 Module UnitStandIn
     Private Port As IO.Ports.SerialPort
     Private SysCode As Byte = 5
     Private Rows As New List(Of Byte())
-    Private NodeOf As New Dictionary(Of Integer, Integer)
     Private ConnectedNode As Byte = 0
     Private Delay As Integer = 0
     Private StatePath As String = ""
@@ -34,14 +33,6 @@ Module UnitStandIn
             Dim all As Byte() = File.ReadAllBytes(opt("records"))
             For p As Integer = 0 To all.Length - 256 Step 256
                 Rows.Add(all.Skip(p).Take(256).ToArray())
-            Next
-        End If
-        If opt.ContainsKey("ini") Then
-            Dim inNodes As Boolean = False
-            For Each line In File.ReadAllLines(opt("ini"))
-                If line.StartsWith("[") Then inNodes = (line.Trim() = "[Node Settings]")
-                Dim d() As String = line.Split("="c, ","c)
-                If inNodes AndAlso d.Length = 4 Then NodeOf(CInt(d(3))) = CInt(d(0))
             Next
         End If
         Port = New IO.Ports.SerialPort(opt("port"))
@@ -93,9 +84,7 @@ Module UnitStandIn
                 Dim res As Byte = f(0) Or &HF0
                 Pending.Clear()
                 If f(3) = 1 Then Send(res, &HFF) : Return
-                ' Option 1 (returned log) names the node by its code, the others by its number.
                 Dim node As Integer = f(4)
-                If Not (f(0) = &H32 AndAlso f(5) = 1) AndAlso NodeOf.ContainsKey(node) Then node = NodeOf(node)
                 Dim mine = Rows.Where(Function(r) r(6) = node).ToList()
                 Send(res, 0, 0, 0, node, CByte(mine.Count >> 8), CByte(mine.Count And &HFF))
                 For i As Integer = 0 To mine.Count - 1

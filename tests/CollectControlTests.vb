@@ -1,0 +1,130 @@
+Imports System.IO.Ports
+Imports System.Threading
+
+''' <summary>
+''' CollectControl's exchanges, run as DialogProgress and FormSetting run them, against the unit
+''' stand-in (or the test acting as the unit) on a socat pair that each test starts and stops.
+''' </summary>
+Public Class CollectControlTests
+    Implements IDisposable
+
+    Private ReadOnly Line As String = Path.Combine(Path.GetTempPath(), "line-" & Guid.NewGuid().ToString("N").Substring(0, 8))
+    Private ReadOnly Procs As New List(Of Process)
+
+    Public Sub New()
+        AppInfo.LoadSettings()
+        Directory.CreateDirectory(Line)
+        Start("socat", $"pty,link={Line}/ttyUnit,raw,echo=0 pty,link={Line}/ttyProgram,raw,echo=0", Line & "/ttyProgram")
+        AppInfo.PortNumber = Line & "/ttyProgram"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In Procs
+            p.Kill() : p.WaitForExit()
+        Next
+        AppInfo.PortNumber = ""
+        Directory.Delete(Line, True)
+    End Sub
+
+    Private Sub Start(file As String, args As String, ready As String)
+        Procs.Add(Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False}))
+        For i As Integer = 1 To 100
+            If IO.File.Exists(ready) Then Return
+            Thread.Sleep(100)
+        Next
+        Throw New TimeoutException(file)
+    End Sub
+
+    ''' <summary>Starts the stand-in on the unit's end; its state file shows it has opened.</summary>
+    Private Sub Unit(args As String)
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Start("mono", $"{dir}UnitStandIn.exe -port {Line}/ttyUnit -state {Line}/state {args}", Line & "/state")
+    End Sub
+
+    ''' <summary>Runs one session with no synchronizing object and returns the event it ended in.</summary>
+    Private Function Run(records As ICommand, process As CollectControl.Process, Optional ch As Integer = 0,
+                         Optional information As Integer = 0) As EventArgs
+        Dim cc As New CollectControl With {.Records = records, .ExecProcess = process, .ExecCH = ch, .ExecInformation = information}
+        Dim result As EventArgs = Nothing
+        Dim done As New ManualResetEvent(False)
+        AddHandler cc.Completed, Sub(s, e) result = e : done.Set()
+        AddHandler cc.Failed, Sub(s, e) result = e : done.Set()
+        Assert.True(cc.ExecStart(Nothing))
+        Assert.True(done.WaitOne(30000))
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub SystemCheckAndLogAllFillFailRecords()
+        Unit($"-system 5 -records {AppDomain.CurrentDomain.BaseDirectory}KE-4XG_Sample.dat")
+        Dim recs As New FailRecords
+        Dim e = CType(Run(recs, CollectControl.Process.LogAll, -1), CollectControl.CompletedEventArgs)
+        Assert.Equal(CollectControl.Process.LogAll, e.Code)
+        Assert.Equal(5, recs.SystemCode)
+        Assert.Equal({2, 1, 2, 1}, {recs(0).Count, recs(5).Count, recs.CHRecords(1).Count, recs.CHRecords(2).Count})
+        Assert.Equal(360000UI, recs(0)(1).UsageTime)
+    End Sub
+
+    <Fact>
+    Public Sub LogOfEveryChannelReadsEachRCNode()
+        Unit($"-system 7 -records {AppDomain.CurrentDomain.BaseDirectory}KE-6XG_Sample.dat")
+        Dim recs As New FailRecords
+        Assert.IsType(Of CollectControl.CompletedEventArgs)(Run(recs, CollectControl.Process.Log, -1))
+        Assert.Equal({0, 2, 1}, {recs(0).Count, recs.CHRecords(1).Count, recs.CHRecords(3).Count})
+    End Sub
+
+    <Fact>
+    Public Sub SettingsWriteChangesTheNextInformation()
+        Unit("-system 7")
+        Dim info As New InfoRecord
+        Run(info, CollectControl.Process.Information, information:=CollectControl.INF_DIPSW)
+        Assert.Equal(1, LogTools.AnalizeConfig_6XG(info.MemoryConfig, LogTools.ConfigType_6XG.ShiftPose))
+        info.MemoryConfig = LogTools.SetConfig_6XG(info.MemoryConfig, LogTools.ConfigType_6XG.ShiftPose, 3)
+        info.SettingFlag = True
+        info.ExecProcess = CollectControl.Process.Setting
+        Assert.IsType(Of CollectControl.CompletedEventArgs)(Run(info, CollectControl.Process.Setting))
+        Assert.Equal(0, info.SettingResults)
+        Dim after As New InfoRecord
+        Run(after, CollectControl.Process.Information, information:=CollectControl.INF_DIPSW)
+        Assert.Equal(3, LogTools.AnalizeConfig_6XG(after.MemoryConfig, LogTools.ConfigType_6XG.ShiftPose))
+        Assert.Equal(1, LogTools.AnalizeConfig_6XG(after.OperateConfig, LogTools.ConfigType_6XG.ShiftPose))
+    End Sub
+
+    <Fact>
+    Public Sub CheckUSBPortOpensThePairButNotAMissingPort()
+        Assert.True(AppInfo.CheckUSBPort())
+        Assert.False(AppInfo.CheckUSBPort(Line & "/none"))
+    End Sub
+
+    <Fact>
+    Public Sub NoAnswerEndsInNonResponseAfterTheRetries()
+        Dim e = CType(Run(New InfoRecord, CollectControl.Process.Information, information:=CollectControl.INF_CONNECTED), CollectControl.FailedEventArgs)
+        Assert.Equal("No response from the unit", e.Message)
+    End Sub
+
+    ''' <summary>The test is the unit: each request gets the next crafted frames.</summary>
+    Private Function Crafted(process As CollectControl.Process, ParamArray answers As Byte()()) As CollectControl.ErrorCodes
+        Using port As New SerialPort(Line & "/ttyUnit") With {.ReadTimeout = 5000}
+            port.Open()
+            Dim session = Tasks.Task.Run(Function() Run(New FailRecords, process))
+            For Each a In answers
+                Dim request(2) As Byte
+                For i As Integer = 0 To 2 : request(i) = CByte(port.ReadByte()) : Next
+                For i As Integer = 0 To request(1) : port.ReadByte() : Next
+                port.Write(a, 0, a.Length)
+            Next
+            Return CType(session.Result, CollectControl.FailedEventArgs).Code
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub WrongChecksumFails()
+        Assert.Equal(CollectControl.ErrorCodes.Checksum, Crafted(CollectControl.Process.LogAll, {&HF0, 1, 0, 5, 7}))
+    End Sub
+
+    <Fact>
+    Public Sub WrongSequenceFails()
+        Assert.Equal(CollectControl.ErrorCodes.Sequence, Crafted(CollectControl.Process.LogAll, {&HF0, 1, 0, 5, 6},
+            {&HF1, 6, 0, 0, 0, 0, 0, 0, 1, 7, &HF1, 1, 0, 2, 3}))
+    End Sub
+End Class
