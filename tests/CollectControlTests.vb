@@ -1,4 +1,3 @@
-Imports System.IO.Ports
 Imports System.Threading
 
 ''' <summary>
@@ -37,9 +36,12 @@ Public Class CollectControlTests
 
     ''' <summary>Starts the stand-in on the unit's end; its state file shows it has opened.</summary>
     Private Sub Unit(args As String)
-        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
-        Start("mono", $"{dir}UnitStandIn.exe -port {Line}/ttyUnit -state {Line}/state {args}", Line & "/state")
+        Start("mono", $"{Beside("UnitStandIn.exe")} -port {Line}/ttyUnit -state {Line}/state {args}", Line & "/state")
     End Sub
+
+    Private Shared Function Beside(name As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name)
+    End Function
 
     ''' <summary>Runs one session with no synchronizing object and returns the event it ended in.</summary>
     Private Function Run(records As ICommand, process As CollectControl.Process, Optional ch As Integer = 0,
@@ -47,8 +49,12 @@ Public Class CollectControlTests
         Dim cc As New CollectControl With {.Records = records, .ExecProcess = process, .ExecCH = ch, .ExecInformation = information}
         Dim result As EventArgs = Nothing
         Dim done As New ManualResetEvent(False)
-        AddHandler cc.Completed, Sub(s, e) result = e : done.Set()
-        AddHandler cc.Failed, Sub(s, e) result = e : done.Set()
+        Dim finish = Sub(e As EventArgs)
+                         result = e
+                         done.Set()
+                     End Sub
+        AddHandler cc.Completed, Sub(s, e) finish(e)
+        AddHandler cc.Failed, Sub(s, e) finish(e)
         Assert.True(cc.ExecStart(Nothing))
         Assert.True(done.WaitOne(30000))
         Return result
@@ -56,7 +62,7 @@ Public Class CollectControlTests
 
     <Fact>
     Public Sub SystemCheckAndLogAllFillFailRecords()
-        Unit($"-system 5 -records {AppDomain.CurrentDomain.BaseDirectory}KE-4XG_Sample.dat")
+        Unit($"-system 5 -records {Beside("KE-4XG_Sample.dat")}")
         Dim recs As New FailRecords
         Dim e = CType(Run(recs, CollectControl.Process.LogAll, -1), CollectControl.CompletedEventArgs)
         Assert.Equal(CollectControl.Process.LogAll, e.Code)
@@ -67,7 +73,7 @@ Public Class CollectControlTests
 
     <Fact>
     Public Sub LogOfEveryChannelReadsEachRCNode()
-        Unit($"-system 7 -records {AppDomain.CurrentDomain.BaseDirectory}KE-6XG_Sample.dat")
+        Unit($"-system 7 -records {Beside("KE-6XG_Sample.dat")}")
         Dim recs As New FailRecords
         Assert.IsType(Of CollectControl.CompletedEventArgs)(Run(recs, CollectControl.Process.Log, -1))
         Assert.Equal({0, 2, 1}, {recs(0).Count, recs.CHRecords(1).Count, recs.CHRecords(3).Count})
@@ -104,7 +110,7 @@ Public Class CollectControlTests
 
     ''' <summary>The test is the unit: each request gets the next crafted frames.</summary>
     Private Function Crafted(process As CollectControl.Process, ParamArray answers As Byte()()) As CollectControl.ErrorCodes
-        Using port As New SerialPort(Line & "/ttyUnit") With {.ReadTimeout = 5000}
+        Using port As New IO.Ports.SerialPort(Line & "/ttyUnit") With {.ReadTimeout = 5000}
             port.Open()
             Dim session = Tasks.Task.Run(Function() Run(New FailRecords, process))
             For Each a In answers
