@@ -36,11 +36,11 @@ Public Class Config
     ''' <param name="lpKeyName">キー名</param>
     ''' <param name="lpString">キーに対する値</param>
     ''' <param name="lpFileName">INIファイルがある場所</param>
-    <Runtime.InteropServices.DllImport("KERNEL32.DLL")>
     Public Shared Function WritePrivateProfileString(ByVal lpAppName As String,
       ByVal lpKeyName As String,
       ByVal lpString As String,
       ByVal lpFileName As String) As Integer
+        Return Kernel32Ini.WritePrivateProfileString(lpAppName, lpKeyName, lpString, lpFileName)
     End Function
     ''' <summary>
     ''' INI設定を読込するWIN32のlibraryをインポートする
@@ -51,7 +51,6 @@ Public Class Config
     ''' <param name="lpReturnedString">キーに対する値が得られる</param>
     ''' <param name="nSize">lpReturnedStringのバッファサイズ</param>
     ''' <param name="lpFileName">INIファイルがある場所</param>
-    <Runtime.InteropServices.DllImport("Kernel32.dll", CharSet:=Runtime.InteropServices.CharSet.Auto)>
     Public Shared Function GetPrivateProfileString(
         ByVal lpAppName As String,
         ByVal lpKeyName As String,
@@ -59,6 +58,7 @@ Public Class Config
         ByVal lpReturnedString As System.Text.StringBuilder,
         ByVal nSize As Integer,
         ByVal lpFileName As String) As Integer
+        Return Kernel32Ini.GetPrivateProfileString(lpAppName, lpKeyName, lpDefault, lpReturnedString, nSize, lpFileName)
     End Function
     ''' <summary>
     ''' 設定ファイルのINTタイプキーに対する値を取得するライブラリーを呼び出す。
@@ -67,23 +67,23 @@ Public Class Config
     ''' <param name="lpKeyName">キー名</param>
     ''' <param name="nDefault">キーに対する値がない時、デフォルト値を設定する</param>
     ''' <param name="lpFileName">INIファイルがある場所</param>
-    <Runtime.InteropServices.DllImport("Kernel32.dll", CharSet:=Runtime.InteropServices.CharSet.Auto)>
     Public Shared Function GetPrivateProfileInt(
         ByVal lpAppName As String,
         ByVal lpKeyName As String,
         ByVal nDefault As Integer,
         ByVal lpFileName As String) As Integer
+        Return Kernel32Ini.GetPrivateProfileInt(lpAppName, lpKeyName, nDefault, lpFileName)
     End Function
     ''' <summary>
     ''' Win32 fills the buffer with the section's "key=value" lines, each ending in a null
     ''' character, and returns the count of characters copied. Missing files or sections yield an
     ''' empty buffer.
     ''' </summary>
-    <Runtime.InteropServices.DllImport("KERNEL32.DLL", CharSet:=Runtime.InteropServices.CharSet.Auto)>
     Public Shared Function GetPrivateProfileSection(ByVal appName As String,
-                                                    ByVal returnedString As String,
+                                                    ByRef returnedString As String,
                                                     ByVal bufferSize As Integer,
                                                     ByVal fileName As String) As Integer
+        Return Kernel32Ini.GetPrivateProfileSection(appName, returnedString, bufferSize, fileName)
     End Function
     ''' <summary>
     ''' 設定の読込を行います。
