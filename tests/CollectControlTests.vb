@@ -19,7 +19,7 @@ Public Class CollectControlTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each p In Procs
-            p.Kill() : p.WaitForExit()
+            If Not p.HasExited Then p.Kill() : p.WaitForExit()
         Next
         AppInfo.PortNumber = ""
         Directory.Delete(Line, True)
