@@ -373,10 +373,11 @@ Public Class ConfigSetting
             ' is deleted below.
             Case DialogResult.OK
 
-                ' Refuses to overwrite the tool's own ini in the application folder. This is an
-                ' exact string comparison against the path built here, so the same file reached
-                ' through a different spelling of the path is not caught.
-                If sfd.FileName = (My.Application.Info.DirectoryPath() & If(Microsoft.VisualBasic.Right(My.Application.Info.DirectoryPath, 1) <> "\", "\", "") & "DALTEVANLogTool.ini") Then
+                ' Refuses to overwrite the tool's own ini in the application folder. "/" and "\"
+                ' count as the same separator; otherwise this is an exact string comparison against
+                ' the path built here, so the same file reached through a different spelling of the
+                ' path is not caught.
+                If sfd.FileName.Replace("/", "\") = (My.Application.Info.DirectoryPath() & If(Microsoft.VisualBasic.Right(My.Application.Info.DirectoryPath, 1) <> "\", "\", "") & "DALTEVANLogTool.ini").Replace("/", "\") Then
                     Return 2
                 End If
 
