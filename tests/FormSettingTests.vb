@@ -1,0 +1,282 @@
+Imports System.Globalization
+Imports SeldeZa.My.Resources
+
+''' <summary>
+''' The settings screen's jobs as the program runs them: FormMenu's DIP-SW button, DialogPassword,
+''' then FormSetting against the unit stand-in of system 5 to 8 (or 0, not set); a timer plays the
+''' steps, pressing buttons and answering the modal dialogs.
+''' </summary>
+Public Class FormSettingTests
+    Implements IDisposable
+
+    Private Line As UnitLine
+    Private ReadOnly AppDir As String = Config.IniFilePath.Substring(0, Config.IniFilePath.LastIndexOf("\"))
+    Private ReadOnly Out As String = Path.Combine(Path.GetTempPath(), "set-" & Guid.NewGuid().ToString("N").Substring(0, 8))
+    ''' <summary>What the steps saw: DialogExec's result texts, message texts, labels.</summary>
+    Private ReadOnly Seen As New List(Of String)
+    ''' <summary>The screen after the last step: each row's cells joined by "|", then the system label.</summary>
+    Private Shown As String()
+    Private Shared ReadOnly Names As New Dictionary(Of Integer, String) From {{5, "KE-4XG"}, {6, "KE-5XG"}, {7, "KE-6XG"}, {8, "KE-7XG"}}
+
+    Public Sub New()
+        Directory.CreateDirectory(Out)
+        Ini("Debug", "0") : Ini("Processing", "0") : Ini("Language", "en-US")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Line?.Dispose()
+        Ini("Debug", "0") : Ini("Processing", "0") : Ini("Language", "en-US")
+        My.Application.ChangeUICulture("en-US")
+        For Each f In {"/SerialCode.txt", "/ConfigSettings/ConfigData_KE-6XG_insp.ini", "/ConfigSettings/ConfigData_KE-7XG_insp.ini"}
+            File.Delete(AppDir & f)
+        Next
+        Directory.Delete(Out, True)
+    End Sub
+
+    Private Shared Sub Ini(key As String, value As String)
+        Config.WritePrivateProfileString("Application Settings", key, value, Config.IniFilePath)
+    End Sub
+
+    Private Sub Unit(sys As Integer)
+        Line = New UnitLine("-system " & sys)
+    End Sub
+
+    ''' <summary>A line of the stand-in's state: System, Memory (e.g. 02-00-30-00-00) or Serial.</summary>
+    Private Function State(key As String) As String
+        Return Line.State.Split({vbLf}, StringSplitOptions.None).First(Function(l) l.StartsWith(key & "=")).Substring(key.Length + 1)
+    End Function
+
+    ''' <summary>The stand-in's memory bytes as the program decodes them for the current system.</summary>
+    Private Function Decoded() As Data.DataTable
+        Return LogTools.AnalizeConfig(State("Memory").Split("-"c).Select(Function(h, i) Tuple.Create(i, Convert.ToByte(h, 16))).ToDictionary(Function(p) p.Item1, Function(p) p.Item2))
+    End Function
+
+    Private Function ShiftPose() As Integer
+        Return CInt(Decoded().Rows.Cast(Of Data.DataRow)().First(Function(r) r("item") = LogMessages.C_ShiftPose)("raw"))
+    End Function
+
+    ''' <summary>
+    ''' Opens FormMenu, presses DIP-SW, answers the password and then runs one step per tick while
+    ''' the screen is idle (its read done, DialogExec showing its result) or a modal dialog is on
+    ''' top. Steps run from the message loop (a Mono timer does not tick inside its own handler), so
+    ''' a step may leave a modal dialog open for the next one. Closes everything after the last step
+    ''' (or 60 s) and rethrows what a step threw. Returns the last FormSetting opened.
+    ''' </summary>
+    Private Function Play(password As String, ParamArray steps As Action(Of FormSetting)()) As FormSetting
+        Dim menu As New FormMenu, fs As FormSetting = Nothing, i = -1, failure As Exception = Nothing
+        Dim deadline = Now.AddSeconds(60), t As New Timer With {.Interval = 200}
+        Dim post = Sub(a As Action) menu.BeginInvoke(Sub()
+                                                         Try
+                                                             a()
+                                                         Catch ex As Exception
+                                                             failure = If(failure, ex)
+                                                         End Try
+                                                     End Sub)
+        AddHandler t.Tick,
+            Sub()
+                Dim open = Application.OpenForms.Cast(Of Form)().ToArray()
+                Dim box = open.FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                If box IsNot Nothing Then failure = If(failure, New Exception("MessageBox")) : box.Close() : Return
+                If Now > deadline Then failure = If(failure, New TimeoutException(String.Join(",", open.Select(Function(f) f.Name))))
+                Dim pass = open.OfType(Of DialogPassword)().FirstOrDefault()
+                If pass IsNot Nothing Then pass.TextPass.Text = password : pass.ButtonClose.PerformClick() : Return
+                fs = If(open.OfType(Of FormSetting)().LastOrDefault(), fs)
+                Dim top = open.Last(), exec = TryCast(top, DialogExec)
+                If failure Is Nothing AndAlso (top Is fs AndAlso Not fs.ButtonInit.Enabled OrElse exec IsNot Nothing AndAlso Not exec.ButtonClose.Visible) Then Return
+                If i < 0 Then
+                    i = 0 : post(Sub() menu.ButtonDIP.PerformClick())
+                ElseIf i < steps.Length AndAlso failure Is Nothing Then
+                    Dim s = steps(i), f = fs
+                    i += 1 : post(Sub() s(f))
+                ElseIf open.Length > 1 Then
+                    If Shown Is Nothing AndAlso fs IsNot Nothing Then Shown = fs.ViewSetting.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).Concat({fs.LabelSystem.Text}).ToArray()
+                    top.Close()
+                Else
+                    t.Stop() : menu.Close()
+                End If
+            End Sub
+        t.Start()
+        Application.Run(menu)
+        If failure IsNot Nothing Then Throw New Exception("step " & i, failure)
+        Return fs
+    End Function
+
+    Private Shared Function Dialog(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
+    Private Shared Sub Yes(f As FormSetting)
+        Dialog(Of DialogMessage)().Yes_Button.PerformClick()
+    End Sub
+
+    ''' <summary>Notes the text of the open DialogMessage and presses its OK (Yes) button.</summary>
+    Private Sub Note(f As FormSetting)
+        Seen.Add(Dialog(Of DialogMessage)().TextBox1.Text) : Yes(f)
+    End Sub
+
+    ''' <summary>Notes the result DialogExec shows and closes it; the screen then reads the unit again.</summary>
+    Private Sub Finish(f As FormSetting)
+        Dim d = Dialog(Of DialogExec)()
+        Seen.Add(d.LabelComplete.Text)
+        d.ButtonClose.PerformClick()
+    End Sub
+
+    ''' <summary>A row's button, DialogSetting's choice of the value with the given key, its Set button and the confirmation.</summary>
+    Private Function Change(row As Integer, key As Integer) As Action(Of FormSetting)()
+        Return {Sub(f) GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.ViewSetting, {New DataGridViewCellEventArgs(0, row)}),
+                Sub(f)
+                    Dim d = Dialog(Of DialogSetting)()
+                    d.ComboSetting.SelectedValue = key
+                    d.ButtonSetting.PerformClick()
+                End Sub, AddressOf Yes, AddressOf Finish}
+    End Function
+
+    ''' <summary>Types a path into the open (Mono) file dialog and accepts it.</summary>
+    Private Shared Sub FileName(path As String)
+        Dim d = Application.OpenForms.Cast(Of Form)().Last()
+        Dim all = Function(c As Control) c.Controls.Cast(Of Control)()
+        all(d).Concat(all(d).SelectMany(all)).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+        CType(d.AcceptButton, Button).PerformClick()
+    End Sub
+
+    ''' <summary>A column of the screen after the last step.</summary>
+    Private Function Column(col As Integer) As String()
+        Return Shown.Take(Shown.Length - 1).Select(Function(r) r.Split("|"c)(col)).ToArray()
+    End Function
+
+    Private Function Label(sys As Integer) As String
+        Return "System : " & LogMessages.ResourceManager.GetString(If(sys = 0, "T_NotSet", "T_Ke" & (sys - 1) & "xg"))
+    End Function
+
+    <Fact>
+    Public Sub WrongPasswordOpensNothing()
+        Unit(5)
+        Assert.Null(Play("SP_SETING"))
+    End Sub
+
+    <Theory, InlineData(5, 11), InlineData(6, 12), InlineData(7, 12), InlineData(8, 10)>
+    Public Sub ReadingShowsOperateMemoryAndSystem(sys As Integer, rows As Integer)
+        Unit(sys)
+        Dim buttons As Boolean() = Nothing
+        Play("SP_SETTING", Sub(f) buttons = {f.ButtonInit.Visible, f.ButtonUserInit.Visible, f.ButtonSystemSelect.Visible, f.ButtonInspec.Visible, f.ButtonSerial.Visible})
+        Dim expect = Decoded().Rows.Cast(Of Data.DataRow)().Select(Function(r) CStr(r("value")))
+        Assert.Equal(rows, Shown.Length - 1)
+        Assert.Equal(expect, Column(1)) : Assert.Equal(expect, Column(2))
+        Assert.Equal(Label(sys), Shown.Last())
+        Assert.Equal({sys < 7, sys >= 7, sys >= 7, False, False}, buttons)
+    End Sub
+
+    <Theory, InlineData(5, 8, 3, "02-00-30-00-00"), InlineData(6, 0, 1, "82-00-00-00-00"), InlineData(7, 9, 5, "02-00-00-05-00"), InlineData(8, 9, 20, "02-00-14-00-00")>
+    Public Sub ARowChangedThroughDialogSettingIsWrittenAndReadBack(sys As Integer, row As Integer, key As Integer, bytes As String)
+        Unit(sys)
+        Play("SP_SETTING", Change(row, key))
+        Assert.Equal({LogMessages.SettingOK}, Seen)
+        Assert.Equal(bytes, State("Memory"))
+        Dim u = Decoded().Rows(row)
+        Assert.Equal(key.ToString(), u("raw"))
+        Assert.Equal(u("value"), Column(2)(row))
+    End Sub
+
+    <Theory, InlineData(5), InlineData(6), InlineData(7), InlineData(8)>
+    Public Sub SaveWritesAFileAndLoadMarksTheTableForWrite(sys As Integer)
+        Unit(sys)
+        Dim file = Out & "/settings.ini", saved = ""
+        Play("SP_SETTING", Sub(s) s.ButtonSave.PerformClick(), Sub(s) FileName(file),
+                     Sub(s)
+                         saved = IO.File.ReadAllText(file)
+                         Config.WritePrivateProfileString(Names(sys), "ShiftPose", "3", file)
+                         s.ButtonLoad.PerformClick()
+                     End Sub, Sub(s) FileName(file),
+                     Sub(s)
+                         Seen.Add(s.PanelSetting.BackColor.Name & " " & s.ButtonWrite.Enabled)
+                         s.ButtonWrite.PerformClick()
+                     End Sub, AddressOf Yes, AddressOf Finish, Sub(s) Seen.Add(s.PanelSetting.BackColor.Name))
+        Assert.StartsWith("[" & Names(sys) & "]", saved)
+        Assert.Equal(Shown.Length - 1, saved.Split(vbLf).Count(Function(l) l.Contains("=")))
+        Assert.Contains("ShiftPose=1", saved)
+        Assert.Equal({"Gold True", LogMessages.SettingOK, "Control"}, Seen)
+        Assert.Equal(3, ShiftPose())
+    End Sub
+
+    <Theory, InlineData(5, 3, "ButtonInit"), InlineData(6, 1, "ButtonInit"), InlineData(7, 3, "ButtonUserInit"), InlineData(8, 1, "ButtonUserInit")>
+    Public Sub InitializeRestoresTheDefaults(sys As Integer, key As Integer, button As String)
+        Unit(sys)
+        Play("SP_SETTING", Change(0, key).Concat({Sub(s) CType(s.Controls(button), Button).PerformClick(), AddressOf Yes, AddressOf Finish}).ToArray())
+        Assert.Equal({LogMessages.SettingOK, LogMessages.SettingOK}, Seen)
+        Assert.Equal("02-00-00-00-00", State("Memory"))
+        Assert.Equal(Column(1), Column(2))
+    End Sub
+
+    <Theory, InlineData(5, "02-02-77-19-00"), InlineData(6, "62-00-00-00-00")>
+    Public Sub InspectionPresetIsWritten(sys As Integer, bytes As String)
+        Ini("Processing", "8")
+        Unit(sys)
+        Play("SP_SETTING", Sub(f) f.ButtonInspec.PerformClick(), AddressOf Yes, AddressOf Finish)
+        Assert.Equal(bytes, State("Memory"))
+    End Sub
+
+    <Theory, InlineData(7), InlineData(8)>
+    Public Sub InspectionPresetIsReadFromItsFile(sys As Integer)
+        Ini("Processing", "8")
+        Unit(sys)
+        Dim file = AppDir & "/ConfigSettings/ConfigData_" & Names(sys) & "_insp.ini"
+        Play("SP_SETTING", Sub(f) f.ButtonInspec.PerformClick(), AddressOf Yes, AddressOf Note,
+             Sub(f) f.ButtonSave.PerformClick(), Sub(f) FileName(file),
+             Sub(f)
+                 Config.WritePrivateProfileString(Names(sys), "ShiftPose", "3", file)
+                 f.ButtonInspec.PerformClick()
+             End Sub, AddressOf Yes, AddressOf Finish)
+        Assert.Equal({LogMessages.T_FileReadError, LogMessages.SettingOK}, Seen)
+        Assert.Equal(3, ShiftPose())
+    End Sub
+
+    <Fact>
+    Public Sub SystemSelectedByTheButtonIsReportedByTheUnit()
+        Unit(7)
+        Play("SP_SETTING", Sub(s) s.ButtonSystemSelect.PerformClick(),
+                     Sub(s)
+                         Dim d = Dialog(Of DialogSelectSystem)()
+                         Seen.Add(d.ButtonKE6XG.Enabled & " " & d.ButtonKE7XG.Enabled)
+                         d.ButtonKE7XG.PerformClick()
+                     End Sub, AddressOf Finish)
+        Assert.Equal({"False True", LogMessages.SettingOK}, Seen)
+        Assert.Equal("8", State("System"))
+        Assert.Equal(Label(8), Shown.Last())
+    End Sub
+
+    <Fact>
+    Public Sub UnitWithoutSystemAsksForOneByItself()
+        Unit(0)
+        Play("SP_SETTING", Sub(s) Dialog(Of DialogSelectSystem)().ButtonKE6XG.PerformClick(),
+                     Sub(s)
+                         Seen.Add(s.LabelSystem.Text)
+                         Finish(s)
+                     End Sub)
+        Assert.Equal({Label(0), LogMessages.SettingOK}, Seen)
+        Assert.Equal("7", State("System"))
+        Assert.Equal(Label(7), Shown.Last())
+    End Sub
+
+    <Fact>
+    Public Sub SerialCodeFromItsFileReachesTheUnit()
+        Ini("Debug", "1")
+        IO.File.WriteAllText(AppDir & "/SerialCode.txt", "SN-0001")
+        Unit(5)
+        Play("SP_SETTING", Sub(f) f.ButtonSerial.PerformClick(), AddressOf Finish)
+        Assert.Equal("SN-0001", State("Serial"))
+    End Sub
+
+    <Fact>
+    Public Sub LanguageChangeReopensTheScreen()
+        Unit(5)
+        Dim first As FormSetting = Nothing
+        Play("SP_SETTING", Sub(s)
+                                       first = s
+                                       s.ComboLanguage.SelectedIndex = 0
+                                       GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.ComboLanguage, {EventArgs.Empty})
+                                   End Sub, Sub(s) Seen.Add((s Is first) & " " & s.ComboLanguage.SelectedIndex & " " & Threading.Thread.CurrentThread.CurrentUICulture.Name))
+        Assert.Equal({"False 0 ja-JP"}, Seen)
+        Assert.Equal("ja-JP", AppInfo.Language)
+        Assert.StartsWith(LogMessages.ResourceManager.GetString("C_ShiftPose", New CultureInfo("ja-JP")) & "|", Shown(0))
+    End Sub
+End Class
