@@ -58,20 +58,26 @@ Public Class FormSettingTests
     ''' <summary>
     ''' Opens FormMenu, presses DIP-SW, answers the password and then runs one step per tick while
     ''' the screen is idle (its read done, DialogExec showing its result) or a modal dialog is on
-    ''' top. Steps run from the message loop (a Mono timer does not tick inside its own handler), so
-    ''' a step may leave a modal dialog open for the next one. Closes everything after the last step
-    ''' (or 60 s) and rethrows what a step threw. Returns the last FormSetting opened.
+    ''' top. Each step runs from a one-shot timer of its own (a Mono timer does not tick inside its
+    ''' own handler, and BeginInvoke would restore the culture a step changes), so a step may leave a
+    ''' modal dialog open for the next one. Closes everything after the last step (or 60 s) and
+    ''' rethrows what a step threw. Returns the last FormSetting opened.
     ''' </summary>
     Private Function Play(password As String, ParamArray steps As Action(Of FormSetting)()) As FormSetting
         Dim menu As New FormMenu, fs As FormSetting = Nothing, i = -1, failure As Exception = Nothing
         Dim deadline = Now.AddSeconds(60), t As New Timer With {.Interval = 200}
-        Dim post = Sub(a As Action) menu.BeginInvoke(Sub()
-                                                         Try
-                                                             a()
-                                                         Catch ex As Exception
-                                                             failure = If(failure, ex)
-                                                         End Try
-                                                     End Sub)
+        Dim post = Sub(a As Action)
+                       Dim once As New Timer With {.Interval = 1}
+                       AddHandler once.Tick, Sub()
+                                                 once.Dispose()
+                                                 Try
+                                                     a()
+                                                 Catch ex As Exception
+                                                     failure = If(failure, ex)
+                                                 End Try
+                                             End Sub
+                       once.Start()
+                   End Sub
         AddHandler t.Tick,
             Sub()
                 Dim open = Application.OpenForms.Cast(Of Form)().ToArray()
