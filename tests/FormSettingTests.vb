@@ -11,6 +11,7 @@ Public Class FormSettingTests
 
     Private Line As UnitLine
     Private ReadOnly AppDir As String = Config.IniFilePath.Substring(0, Config.IniFilePath.LastIndexOf("\"))
+    Private ReadOnly SavedIni As String = File.ReadAllText(Config.IniFilePath)
     Private ReadOnly Out As String = Path.Combine(Path.GetTempPath(), "set-" & Guid.NewGuid().ToString("N").Substring(0, 8))
     ''' <summary>What the steps saw: DialogExec's result texts, message texts, labels.</summary>
     Private ReadOnly Seen As New List(Of String)
@@ -20,12 +21,11 @@ Public Class FormSettingTests
 
     Public Sub New()
         Directory.CreateDirectory(Out)
-        Ini("Debug", "0") : Ini("Processing", "0") : Ini("Language", "en-US")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Line?.Dispose()
-        Ini("Debug", "0") : Ini("Processing", "0") : Ini("Language", "en-US")
+        File.WriteAllText(Config.IniFilePath, SavedIni)
         My.Application.ChangeUICulture("en-US")
         For Each f In {"/SerialCode.txt", "/ConfigSettings/ConfigData_KE-6XG_insp.ini", "/ConfigSettings/ConfigData_KE-7XG_insp.ini"}
             File.Delete(AppDir & f)
