@@ -338,7 +338,7 @@ Public Class FailRecord
         CurrentFlag = False
         PreHarfFlag = False
         PreOneFlag = False
-        For x As Integer = 0 To DataSize
+        For x As Integer = 0 To DataSize - 1
             If Not CurrentData(x) = 255 Then
                 CurrentFlag = True
             End If

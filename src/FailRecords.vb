@@ -143,14 +143,16 @@ Public Class FailRecords
     End Property
     Public ReadOnly Property TotalCount(Optional Flag As Boolean = False) As Integer
         Get
+            Dim result As Integer = 0
+            For Each record In _Records.Values
+                result += record.Count
+            Next
             If (Flag) Then
-                Dim result As Integer = _Records.Count
                 For Each chRecord In _CHRecords.Values
                     result += chRecord.Count
                 Next
-                Return result
             End If
-            Return _Records.Count
+            Return result
         End Get
     End Property
     Public ReadOnly Property SelectedCount As Integer
