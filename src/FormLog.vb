@@ -854,7 +854,7 @@ Public Class FormLog
         PanelList.Visible = False
         PanelLog.Visible = True
         ButtonLog.Visible = False
-        ButtonSave.Visible = False
+        ButtonSave.Visible = True
         ButtonClear.Visible = False
         ButtonLatest.Visible = True
         ButtonPrevious.Visible = True
