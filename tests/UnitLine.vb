@@ -1,0 +1,49 @@
+Imports System.Threading
+
+''' <summary>
+''' A socat pseudo-terminal pair with the unit stand-in (stubs/UnitStandIn) on one end, started as
+''' start.sh starts them; the program's end is stored as the port (AppInfo.PortNumber, so also in
+''' the INI). Dispose stops both.
+''' </summary>
+Friend Class UnitLine
+    Implements IDisposable
+
+    ReadOnly Property Dir As String = Path.Combine(Path.GetTempPath(), "line-" & Guid.NewGuid().ToString("N").Substring(0, 8))
+    Private ReadOnly Procs As New List(Of Process)
+
+    ''' <summary>args: the stand-in's options (-system, -node, -delay); rows: its records.</summary>
+    Sub New(args As String, ParamArray rows As Byte()())
+        Directory.CreateDirectory(Dir)
+        WriteDat(Dir & "/records.dat", rows)
+        Try
+            Start("socat", $"pty,link={Dir}/ttyUnit,raw,echo=0 pty,link={Dir}/ttyProgram,raw,echo=0", Dir & "/ttyProgram")
+            Start("mono", $"{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UnitStandIn.exe")} -port {Dir}/ttyUnit -state {Dir}/state -records {Dir}/records.dat {args}", Dir & "/state")
+        Catch
+            Dispose() : Throw
+        End Try
+        AppInfo.PortNumber = Dir & "/ttyProgram"
+    End Sub
+
+    ''' <summary>The stand-in's state file (System=, Memory=, Serial=, Records= lines).</summary>
+    ReadOnly Property State As String
+        Get
+            Return File.ReadAllText(Dir & "/state")
+        End Get
+    End Property
+
+    Private Sub Start(file As String, args As String, ready As String)
+        Procs.Add(Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False}))
+        For i As Integer = 1 To 100
+            If IO.File.Exists(ready) Then Return
+            Thread.Sleep(100)
+        Next
+        Throw New TimeoutException(file)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In Procs
+            If Not p.HasExited Then p.Kill() : p.WaitForExit()
+        Next
+        Directory.Delete(Dir, True)
+    End Sub
+End Class
