@@ -390,6 +390,7 @@ Public Class FormLog
                 If targetFile.ShowDialog() = DialogResult.OK Then
                     Try
                         Results = New FailRecords(targetFile.FileName)
+                        ModuleCommon.SysCode = Results.SystemCode
                         Using fs As New System.IO.FileStream(
                             targetFile.FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                             ' Each record starts with a 7-byte head, and its first byte gives the
