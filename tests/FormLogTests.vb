@@ -271,6 +271,23 @@ Public Class FormLogTests
     End Sub
 
     <Fact>
+    Public Sub DatOfAnotherSystemLoadsInItsOwnLayout()
+        Unit(5)
+        Dim dat = Path.Combine(Out, "KE-6XG_LogAll_20260101000000.dat")
+        WriteDat(dat, Act(7, 0, &HB4, 3600, 0, 1), Rc(3, &HC3, 1800, &H10))
+        Ini("Debug", "1")
+        Play(Sub(f) f.ButtonSave.PerformClick(),
+             Sub(f)
+                 Dim d = Dialog(Of ComboBox)()
+                 All(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = dat
+                 CType(d.AcceptButton, Button).PerformClick()
+             End Sub,
+             Sub(f) f.ViewPORT.CurrentCell = Nothing, Sub(f) f.ViewPORT.CurrentCell = f.ViewPORT.Rows(0).Cells(0),
+             Sub(f) f.ButtonDetail.PerformClick(),
+             Sub(f) Assert.Equal({"System|KE6plus_XG", "Serial|KE7AB-12345"}, Rows(f.ViewSystem).Take(2)))
+    End Sub
+
+    <Fact>
     Public Sub ClearEmptiesTheUnitAfterConfirmation()
         Unit(5)
         Ini("Debug", "1")
