@@ -16,8 +16,8 @@ Public Class FormLogTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Line?.Dispose()
         File.WriteAllText(Config.IniFilePath, Saved)
+        Line?.Dispose()
         My.Application.ChangeUICulture("en-US")
         Directory.Delete(Out, True)
     End Sub
@@ -40,11 +40,12 @@ Public Class FormLogTests
     ''' everything after the last step (or 60 s) and rethrows what a step threw; the last step checks.
     ''' </summary>
     Private Sub Play(ParamArray steps As Action(Of FormLog)())
-        Dim menu As New FormMenu, log As FormLog = Nothing, i = -1, started = True, failure As Exception = Nothing
+        Dim menu As New FormMenu, log As FormLog = Nothing, i = -1, started = True, running = 0, failure As Exception = Nothing
         Dim deadline = Now.AddSeconds(60), t As New Timer With {.Interval = 250}
         ' Steps run outside the tick (a tick that blocks in a modal dialog stops the timer).
-        Dim run = Sub(s As Action)
+        Dim run = Sub(s As Action, counted As Boolean)
                       started = False
+                      running -= counted
                       menu.BeginInvoke(Sub()
                                            started = True
                                            Try
@@ -52,6 +53,7 @@ Public Class FormLogTests
                                            Catch ex As Exception
                                                failure = If(failure, ex)
                                            End Try
+                                           running += counted
                                        End Sub)
                   End Sub
         AddHandler t.Tick,
@@ -60,14 +62,16 @@ Public Class FormLogTests
                 Dim box = open.FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
                 If box IsNot Nothing Then failure = If(failure, New Exception("Message: " & box.Text)) : box.Close() : Return
                 If Now > deadline Then failure = If(failure, New TimeoutException(String.Join(",", open.Select(Function(f) f.Name))))
-                If Not started OrElse (failure Is Nothing AndAlso open.OfType(Of DialogProgress)().Any()) Then Return
+                ' The next step waits for the steps before it, unless they wait on a dialog it answers.
+                Dim asking = open.Any(Function(f) Not (TypeOf f Is FormMenu OrElse TypeOf f Is FormLog OrElse TypeOf f Is DialogProgress))
+                If Not started OrElse (failure Is Nothing AndAlso (open.OfType(Of DialogProgress)().Any() OrElse (running > 0 AndAlso Not asking))) Then Return
                 log = If(open.OfType(Of FormLog)().FirstOrDefault(), log)
                 If i < 0 Then
-                    i = 0 : run(Sub() menu.ButtonLog.PerformClick())
+                    i = 0 : run(Sub() menu.ButtonLog.PerformClick(), False)
                 ElseIf log Is Nothing AndAlso failure Is Nothing Then
                 ElseIf i < steps.Length AndAlso failure Is Nothing Then
                     Dim s = steps(i)
-                    i += 1 : run(Sub() s(log))
+                    i += 1 : run(Sub() s(log), True)
                 ElseIf open.Length > 1 Then
                     open.Last().Close()
                 Else
