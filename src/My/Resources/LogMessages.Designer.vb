@@ -222,7 +222,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  查找类似 A 的本地化字符串。
+        '''  查找类似 {0} A 的本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property CV_Ampere() As String
             Get
@@ -267,7 +267,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  查找类似 mm 的本地化字符串。
+        '''  查找类似 {0} mm 的本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property CV_mm() As String
             Get
@@ -312,7 +312,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  查找类似 % 的本地化字符串。
+        '''  查找类似 {0} % 的本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property CV_Percent() As String
             Get
@@ -321,7 +321,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  查找类似 Sec 的本地化字符串。
+        '''  查找类似 {0} Sec 的本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property CV_Sec() As String
             Get
@@ -339,7 +339,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  查找类似 V 的本地化字符串。
+        '''  查找类似 {0} V 的本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property CV_Voltage() As String
             Get
@@ -357,7 +357,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  查找类似 Zero Reset 的本地化字符串。
+        '''  查找类似 Zero Reset {0} 的本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property E_2() As String
             Get
@@ -465,7 +465,7 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  查找类似 保存しました の本地化字符串。
+        '''  查找类似 {0}:{1:D2} の本地化字符串。
         '''</summary>
         Friend Shared ReadOnly Property F_TimeSpan() As String
             Get
