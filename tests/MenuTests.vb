@@ -1,26 +1,115 @@
 Public Class MenuTests
+    Implements IDisposable
+
+    Private ReadOnly Saved As String = File.ReadAllText(SeldeZa.Config.IniFilePath)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.WriteAllText(SeldeZa.Config.IniFilePath, Saved)
+    End Sub
+
+    Private Shared Sub Ini(key As String, value As String)
+        SeldeZa.Config.WritePrivateProfileString("Application Settings", key, value, SeldeZa.Config.IniFilePath)
+    End Sub
+
+    ''' <summary>
+    ''' Runs work, which opens modal dialogs, while a timer answers them: step i is handed the
+    ''' topmost form and returns the action to queue on it, or Nothing while that form is not its one.
+    ''' </summary>
+    Private Shared Sub Answering(work As Action, ParamArray steps As Func(Of Form, Action)())
+        Dim i As Integer = 0, deadline = Now.AddSeconds(30)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   Dim top = Application.OpenForms.Cast(Of Form)().Last()
+                                   Dim act = If(i < steps.Length, steps(i)(top), Nothing)
+                                   If act IsNot Nothing Then
+                                       i += 1 : top.BeginInvoke(act)
+                                   ElseIf Now > deadline AndAlso Not TypeOf top Is SeldeZa.FormMenu Then
+                                       top.Close()
+                                   End If
+                               End Sub
+            t.Start()
+            work()
+        End Using
+        Assert.Equal(steps.Length, i)
+    End Sub
+
+    ''' <summary>A step that acts on the topmost form when it is a T (and ready).</summary>
+    Private Shared Function Answer(Of T As Form)(act As Action(Of T), Optional ready As Func(Of T, Boolean) = Nothing) As Func(Of Form, Action)
+        Return Function(f) If(TypeOf f Is T AndAlso (ready Is Nothing OrElse ready(CType(f, T))), CType(Sub() act(CType(f, T)), Action), Nothing)
+    End Function
+
     ''' <summary>
     ''' The menu starts with the program's title and version, and bits 0, 1 and 2 of the INI's
     ''' Processing value hide the log and switch buttons and show the serial button.
     ''' </summary>
     <Fact>
     Public Sub MenuStartsAndProcessingPicksTheButtons()
-        Dim saved As String = File.ReadAllText(SeldeZa.Config.IniFilePath)
-        Try
-            For Each flag In {0, 7}
-                SeldeZa.Config.WritePrivateProfileString("Application Settings", "Processing", flag.ToString(), SeldeZa.Config.IniFilePath)
-                Using menu As New SeldeZa.FormMenu
-                    menu.Show()
-                    Application.DoEvents()
-                    Assert.Matches("^SeldeZa Ver\.\d+\.\d+\.\d+\.\d+$", menu.Text)
-                    Assert.Equal(flag = 0, menu.ButtonLog.Visible)
-                    Assert.Equal(flag = 0, menu.ButtonDIP.Visible)
-                    Assert.Equal(flag = 7, menu.ButtonSerial.Visible)
-                    Assert.True(menu.ButtonPort.Visible)
-                End Using
-            Next
-        Finally
-            File.WriteAllText(SeldeZa.Config.IniFilePath, saved)
-        End Try
+        For Each flag In {0, 7}
+            Ini("Processing", flag.ToString())
+            Using menu As New SeldeZa.FormMenu
+                menu.Show()
+                Application.DoEvents()
+                Assert.Matches("^SeldeZa Ver\.\d+\.\d+\.\d+\.\d+$", menu.Text)
+                Assert.Equal(flag = 0, menu.ButtonLog.Visible)
+                Assert.Equal(flag = 0, menu.ButtonDIP.Visible)
+                Assert.Equal(flag = 7, menu.ButtonSerial.Visible)
+                Assert.True(menu.ButtonPort.Visible)
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A stored port that fails its check makes an operation ask for one (FormPort with its
+    ''' message); Cancel stops the operation. The port button asks without the message, and the
+    ''' chosen port is written to the INI.
+    ''' </summary>
+    <Fact>
+    Public Sub PortIsAskedForWhenItFailsAndChosenPortIsStored()
+        AppInfo.PortNumber = "/nonexistent/ttyNone"
+        Using menu As New SeldeZa.FormMenu
+            menu.Show()
+            Answering(AddressOf menu.ButtonLog.PerformClick,
+                      Answer(Of FormPort)(Sub(f) f.ButtonCancel.PerformClick(), Function(f) f.LabelMessage.Visible))
+            Assert.Single(Application.OpenForms)
+            Answering(AddressOf menu.ButtonPort.PerformClick,
+                      Answer(Of FormPort)(Sub(f)
+                                              f.ComboPort.Text = "/tmp/ttyChosen"
+                                              f.ButtonOK.PerformClick()
+                                          End Sub, Function(f) Not f.LabelMessage.Visible))
+        End Using
+        AppInfo.LoadSettings()
+        Assert.Equal("/tmp/ttyChosen", AppInfo.PortNumber)
+    End Sub
+
+    ''' <summary>
+    ''' The serial button (Processing bit 2) opens DialogSerialCode: an empty code is refused with
+    ''' a message and nothing is sent; a good code reaches the unit and DialogExec shows the result.
+    ''' </summary>
+    <Fact>
+    Public Sub SerialCodeIsCheckedAndWrittenToTheUnit()
+        Ini("Processing", "4")
+        Using line As New UnitLine("-system 5"), menu As New SeldeZa.FormMenu
+            menu.Show()
+            Dim message As String = "", result As String = ""
+            Answering(AddressOf menu.ButtonSerial.PerformClick,
+                      Answer(Of DialogSerialCode)(Sub(f) f.ButtonWrite.PerformClick()),
+                      Answer(Of DialogMessage)(Sub(f)
+                                                   message = f.TextBox1.Text
+                                                   f.Yes_Button.PerformClick()
+                                               End Sub),
+                      Answer(Of DialogSerialCode)(Sub(f)
+                                                      Assert.Contains("Serial=" & vbLf, line.State & vbLf)
+                                                      f.TextSerial.Text = "SN-0042"
+                                                      f.ButtonWrite.PerformClick()
+                                                  End Sub),
+                      Answer(Of DialogExec)(Sub(f)
+                                                result = f.LabelComplete.Text
+                                                f.Close()
+                                            End Sub, Function(f) f.ButtonClose.Visible),
+                      Answer(Of DialogSerialCode)(Sub(f) f.Close()))
+            Assert.Equal(Global.SeldeZa.My.Resources.LogMessages.T_InputError, message)
+            Assert.Equal(Global.SeldeZa.My.Resources.LogMessages.SettingOK, result)
+            Assert.Contains("Serial=SN-0042", line.State)
+        End Using
     End Sub
 End Class
