@@ -7,36 +7,22 @@ Imports System.Threading
 Public Class CollectControlTests
     Implements IDisposable
 
-    Private ReadOnly Line As String = Path.Combine(Path.GetTempPath(), "line-" & Guid.NewGuid().ToString("N").Substring(0, 8))
-    Private ReadOnly Procs As New List(Of Process)
+    Private Line As New UnitLine(Nothing)
 
     Public Sub New()
         AppInfo.LoadSettings()
-        Directory.CreateDirectory(Line)
-        Start("socat", $"pty,link={Line}/ttyUnit,raw,echo=0 pty,link={Line}/ttyProgram,raw,echo=0", Line & "/ttyProgram")
-        AppInfo.PortNumber = Line & "/ttyProgram"
+        AppInfo.PortNumber = Line.Dir & "/ttyProgram"
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each p In Procs
-            If Not p.HasExited Then p.Kill() : p.WaitForExit()
-        Next
+        Line.Dispose()
         AppInfo.PortNumber = ""
-        Directory.Delete(Line, True)
     End Sub
 
-    Private Sub Start(file As String, args As String, ready As String)
-        Procs.Add(Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False}))
-        For i As Integer = 1 To 100
-            If IO.File.Exists(ready) Then Return
-            Thread.Sleep(100)
-        Next
-        Throw New TimeoutException(file)
-    End Sub
-
-    ''' <summary>Starts the stand-in on the unit's end; its state file shows it has opened.</summary>
+    ''' <summary>Starts the stand-in on the unit's end of a new pair.</summary>
     Private Sub Unit(args As String)
-        Start("mono", $"{Beside("UnitStandIn.exe")} -port {Line}/ttyUnit -state {Line}/state {args}", Line & "/state")
+        Line.Dispose()
+        Line = New UnitLine(args)
     End Sub
 
     Private Shared Function Beside(name As String) As String
@@ -99,7 +85,7 @@ Public Class CollectControlTests
     <Fact>
     Public Sub CheckUSBPortOpensThePairButNotAMissingPort()
         Assert.True(AppInfo.CheckUSBPort())
-        Assert.False(AppInfo.CheckUSBPort(Line & "/none"))
+        Assert.False(AppInfo.CheckUSBPort(Line.Dir & "/none"))
     End Sub
 
     <Fact>
@@ -110,7 +96,7 @@ Public Class CollectControlTests
 
     ''' <summary>The test is the unit: each request gets the next crafted frames.</summary>
     Private Function Crafted(process As CollectControl.Process, ParamArray answers As Byte()()) As CollectControl.ErrorCodes
-        Using port As New IO.Ports.SerialPort(Line & "/ttyUnit") With {.ReadTimeout = 5000}
+        Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
             port.Open()
             Dim session = Tasks.Task.Run(Function() Run(New FailRecords, process))
             For Each a In answers

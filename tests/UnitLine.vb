@@ -11,13 +11,16 @@ Friend Class UnitLine
     ReadOnly Property Dir As String = Path.Combine(Path.GetTempPath(), "line-" & Guid.NewGuid().ToString("N").Substring(0, 8))
     Private ReadOnly Procs As New List(Of Process)
 
-    ''' <summary>args: the stand-in's options (-system, -node, -delay); rows: its records.</summary>
+    ''' <summary>
+    ''' args: the stand-in's options (-system, -node, -delay, -records); Nothing starts the pair
+    ''' alone, for a test that acts as the unit. rows: the stand-in's records.
+    ''' </summary>
     Sub New(args As String, ParamArray rows As Byte()())
         Directory.CreateDirectory(Dir)
-        WriteDat(Dir & "/records.dat", rows)
+        If rows.Length > 0 Then WriteDat(Dir & "/records.dat", rows) : args &= $" -records {Dir}/records.dat"
         Try
             Start("socat", $"pty,link={Dir}/ttyUnit,raw,echo=0 pty,link={Dir}/ttyProgram,raw,echo=0", Dir & "/ttyProgram")
-            Start("mono", $"{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UnitStandIn.exe")} -port {Dir}/ttyUnit -state {Dir}/state -records {Dir}/records.dat {args}", Dir & "/state")
+            If args IsNot Nothing Then Start("mono", $"{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UnitStandIn.exe")} -port {Dir}/ttyUnit -state {Dir}/state {args}", Dir & "/state")
         Catch
             Dispose() : Throw
         End Try
