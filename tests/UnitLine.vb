@@ -36,7 +36,7 @@ Friend Class UnitLine
 
     Private Sub Start(file As String, args As String, ready As String)
         Procs.Add(Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False}))
-        For i As Integer = 1 To 100
+        For i As Integer = 1 To 300
             If IO.File.Exists(ready) Then Return
             Thread.Sleep(100)
         Next
