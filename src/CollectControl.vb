@@ -649,11 +649,11 @@ Public Class CollectControl
                                     '--- SeqCompleted.
                                     If Me.ExecCH < 0 Then
                                         '--- ExecCH -1/-2 Node Continued.
+                                        If Me._ExecNodesCU.Count > Me._ExecIndexCU Then Me._ExecIndexCU += 1 Else Me._ExecIndex += 1
                                         If Me._ExecNodesCU.Count > Me._ExecIndexCU Then
-                                            ' Progress is the share of nodes already requested,
-                                            ' because the node indexes advance when a request is
-                                            ' built. Example: NodeCount 6 with 2 nodes requested
-                                            ' gives 100 / 6 * 2 = 33.3, stored as 33.
+                                            ' Progress is the share of nodes whose transfer has
+                                            ' ended. Example: NodeCount 6 with 2 nodes read gives
+                                            ' 100 / 6 * 2 = 33.3, stored as 33.
                                             Me.ProgressNo = CType((Me.ProgressTotal / Me.NodeCount) * (Me._ExecIndex + Me._ExecIndexCU), Integer)
                                             ' SystemFlag is cleared so that each further node
                                             ' starts again with the system check before its log
@@ -963,14 +963,14 @@ Public Class CollectControl
             Select Case Me.ExecProcess
                 Case Process.LogAll
                     ' In LogAll every ACT node is requested before any RC node. Each index
-                    ' advances when its request is built.
+                    ' advances when its node's transfer has ended, so a stop or a retry names the
+                    ' node in progress.
                     If Me._ExecNodesCU.Count > Me._ExecIndexCU Then
                         Me.RequestCode = REQ_LOG
                         numSend(1) = REQ_LOG_LEN : numSend(2) = 0
                         numSend(3) = If(Code = Cause.Cancel, COL_STP, COL_GET)
                         numSend(4) = Me._ExecNodesCU(Me._ExecIndexCU)
                         dataLength = 4
-                        Me._ExecIndexCU += 1
                     Else
                         Me.RequestCode = REQ_RET
                         numSend(1) = REQ_RET_LEN : numSend(2) = 0
@@ -978,7 +978,6 @@ Public Class CollectControl
                         numSend(4) = Me._ExecNodesCH(Me._ExecIndex)
                         numSend(5) = 0 '--- Option.
                         dataLength = 5
-                        Me._ExecIndex += 1
                     End If
 
                 Case Process.Log
@@ -996,7 +995,6 @@ Public Class CollectControl
                         numSend(4) = Me._ExecNodesCH(Me._ExecIndex)
                         numSend(5) = 0 '--- Option.
                         dataLength = 5
-                        If Me.ExecCH < 0 Then Me._ExecIndex += 1
                     End If
 
                 Case Process.Returned

@@ -247,7 +247,7 @@ Public Class FailRecords
             result.Columns.Add("title")
             result.Columns.Add("contents")
             If (_CUNodes.Contains(Me.CurrentNode)) Then
-                If (_SelectedRecords(Me.CurrentNode).Count <= Me.CurrentIndex) Then
+                If (Not _SelectedRecords.ContainsKey(Me.CurrentNode)) OrElse (_SelectedRecords(Me.CurrentNode).Count <= Me.CurrentIndex) Then
                     Return result
                 End If
             ElseIf (Not _CHRecords.ContainsKey(Me.CurrentNode)) Then
@@ -309,7 +309,7 @@ Public Class FailRecords
             result.Columns.Add("title")
             result.Columns.Add("contents")
             If (_CUNodes.Contains(Me.CurrentNode)) Then
-                If (_SelectedRecords(Me.CurrentNode).Count <= Me.CurrentIndex) Then
+                If (Not _SelectedRecords.ContainsKey(Me.CurrentNode)) OrElse (_SelectedRecords(Me.CurrentNode).Count <= Me.CurrentIndex) Then
                     Return result
                 End If
             ElseIf Not (_CHRecords.ContainsKey(Me.CurrentNode)) Then
@@ -391,7 +391,7 @@ Public Class FailRecords
         Get
             Dim rec As New FailRecordACT
             If (_CUNodes.Contains(Me.CurrentNode)) Then
-                If (_SelectedRecords(Me.CurrentNode).Count > Me.CurrentIndex) Then
+                If (_SelectedRecords.ContainsKey(Me.CurrentNode)) AndAlso (_SelectedRecords(Me.CurrentNode).Count > Me.CurrentIndex) Then
                     If (AppInfo.NodeKey(Me.CurrentNode) = "ACT") Then
                         rec = _SelectedRecords(Me.CurrentNode).ElementAt(Me.CurrentIndex).Value
                     End If
@@ -406,7 +406,7 @@ Public Class FailRecords
             ' entry.
             Dim rec As New FailRecord
             If (_CUNodes.Contains(Me.CurrentNode)) Then
-                If (_SelectedRecords(Me.CurrentNode).Count > Me.CurrentIndex) Then
+                If (_SelectedRecords.ContainsKey(Me.CurrentNode)) AndAlso (_SelectedRecords(Me.CurrentNode).Count > Me.CurrentIndex) Then
                     rec = _SelectedRecords(Me.CurrentNode).ElementAt(Me.CurrentIndex).Value
                 End If
             ElseIf (_CHRecords.ContainsKey(Me.CurrentNode)) Then

@@ -168,9 +168,9 @@ Public Class FormLog
             If IsNothing(Results) Then
                 Results = New FailRecords
             End If
-            ' Only the non-channel records are cleared, and this happens before the dialog runs,
-            ' so they are gone whatever the dialog returns. Channel records are kept.
-            Results.ClearRecords()
+            ' Only node 0's records are cleared, and this happens before the dialog runs, so they
+            ' are gone whatever the dialog returns. Other nodes' records are kept.
+            Results.ClearRecords(0)
             LogDialog.ExecProcess = CollectControl.Process.Log
             LogDialog.ExecCH = 0
             LogDialog.Results = Results
@@ -237,12 +237,13 @@ Public Class FormLog
     Private Sub ButtonRetCH_Click(sender As Object, e As EventArgs) Handles ButtonRetCH.Click
         If ComboRetCH.SelectedIndex >= 0 Then
             Using LogDialog As New DialogProgress
-                ' Returned records replace Results entirely. Results.SelectedNode is not reset.
+                ' Returned records replace Results entirely.
                 LogDialog.ExecProcess = CollectControl.Process.Returned
                 LogDialog.ExecCH = ComboRetCH.SelectedValue
                 LogDialog.Results = New FailRecords
                 If LogDialog.ShowDialog() = DialogResult.OK Then
                     Results = LogDialog.Results
+                    Results.SelectedNode = -1
                     SelectedNode = -1
                     DisplayList()
                 End If
@@ -435,6 +436,7 @@ Public Class FormLog
                         Dim ReportBook As New XLWorkbook
                         Dim ReportSheet As IXLWorksheet =
                             ReportBook.AddWorksheet(Now().ToString("yyyy-MM-dd"))
+                        Results.OutputTime = Now()
                         OutputWorksheet(ReportSheet, Info, Results)
                         ' OutputFolder is concatenated with no separator, so it must already end
                         ' with one.
@@ -728,7 +730,7 @@ Public Class FormLog
 
     ''' <summary>
     ''' With CH below 0 everything is rebound, including both SA combos reset to index 0. Otherwise
-    ''' only the unit grid equal to ConnectedNode and the channel grid equal to CH are rebound.
+    ''' the unit grids, which follow the SA filter, and the channel grid equal to CH are rebound.
     ''' </summary>
     Private Sub DisplayList(Optional CH As Integer = -1)
         LabelCounter.Text = String.Format("{0}", Results.TotalCount(True))
@@ -768,42 +770,34 @@ Public Class FormLog
                 LabelSTBD.BackColor = Color.LightSkyBlue
         End Select
 
-        If CH < 0 Or ConnectedNode = 0 Then
-            With ViewPORT
-                .Columns("ColumnPORTTime").DataPropertyName = "time"
-                .Columns("ColumnPORTCode").DataPropertyName = "code"
-                .Columns("ColumnPORTType").DataPropertyName = "type"
-                .AutoGenerateColumns = False
-                .DataSource = Results.ListTable(0)
-            End With
-        End If
-        If CH < 0 Or ConnectedNode = 6 Then
-            With ViewCP
-                .Columns("ColumnCPTime").DataPropertyName = "time"
-                .Columns("ColumnCPCode").DataPropertyName = "code"
-                .Columns("ColumnCPType").DataPropertyName = "type"
-                .AutoGenerateColumns = False
-                .DataSource = Results.ListTable(6)
-            End With
-        End If
-        If CH < 0 Or ConnectedNode = 7 Then
-            With ViewCS
-                .Columns("ColumnCSTime").DataPropertyName = "time"
-                .Columns("ColumnCSCode").DataPropertyName = "code"
-                .Columns("ColumnCSType").DataPropertyName = "type"
-                .AutoGenerateColumns = False
-                .DataSource = Results.ListTable(7)
-            End With
-        End If
-        If CH < 0 Or ConnectedNode = 5 Then
-            With ViewSTBD
-                .Columns("ColumnSTBDTime").DataPropertyName = "time"
-                .Columns("ColumnSTBDCode").DataPropertyName = "code"
-                .Columns("ColumnSTBDType").DataPropertyName = "type"
-                .AutoGenerateColumns = False
-                .DataSource = Results.ListTable(5)
-            End With
-        End If
+        With ViewPORT
+            .Columns("ColumnPORTTime").DataPropertyName = "time"
+            .Columns("ColumnPORTCode").DataPropertyName = "code"
+            .Columns("ColumnPORTType").DataPropertyName = "type"
+            .AutoGenerateColumns = False
+            .DataSource = Results.ListTable(0)
+        End With
+        With ViewCP
+            .Columns("ColumnCPTime").DataPropertyName = "time"
+            .Columns("ColumnCPCode").DataPropertyName = "code"
+            .Columns("ColumnCPType").DataPropertyName = "type"
+            .AutoGenerateColumns = False
+            .DataSource = Results.ListTable(6)
+        End With
+        With ViewCS
+            .Columns("ColumnCSTime").DataPropertyName = "time"
+            .Columns("ColumnCSCode").DataPropertyName = "code"
+            .Columns("ColumnCSType").DataPropertyName = "type"
+            .AutoGenerateColumns = False
+            .DataSource = Results.ListTable(7)
+        End With
+        With ViewSTBD
+            .Columns("ColumnSTBDTime").DataPropertyName = "time"
+            .Columns("ColumnSTBDCode").DataPropertyName = "code"
+            .Columns("ColumnSTBDType").DataPropertyName = "type"
+            .AutoGenerateColumns = False
+            .DataSource = Results.ListTable(5)
+        End With
         If CH < 0 Or CH = 1 Then
             With ViewCH1
                 .Columns("ColumnCH1Time").DataPropertyName = "time"

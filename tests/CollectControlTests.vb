@@ -31,8 +31,9 @@ Public Class CollectControlTests
 
     ''' <summary>Runs one session with no synchronizing object and returns the event it ended in.</summary>
     Private Function Run(records As ICommand, process As CollectControl.Process, Optional ch As Integer = 0,
-                         Optional information As Integer = 0) As EventArgs
-        Dim cc As New CollectControl With {.Records = records, .ExecProcess = process, .ExecCH = ch, .ExecInformation = information}
+                         Optional information As Integer = 0, Optional cc As CollectControl = Nothing) As EventArgs
+        cc = If(cc, New CollectControl)
+        cc.Records = records : cc.ExecProcess = process : cc.ExecCH = ch : cc.ExecInformation = information
         Dim result As EventArgs = Nothing
         Dim done As New ManualResetEvent(False)
         Dim finish = Sub(e As EventArgs)
@@ -100,14 +101,51 @@ Public Class CollectControlTests
             port.Open()
             Dim session = Tasks.Task.Run(Function() Run(New FailRecords, process))
             For Each a In answers
-                Dim request(2) As Byte
-                For i As Integer = 0 To 2 : request(i) = CByte(port.ReadByte()) : Next
-                For i As Integer = 0 To request(1) : port.ReadByte() : Next
+                Request(port)
                 port.Write(a, 0, a.Length)
             Next
             Return CType(session.Result, CollectControl.FailedEventArgs).Code
         End Using
     End Function
+
+    ''' <summary>Reads one request frame: command, length low/high, data, checksum.</summary>
+    Private Shared Function Request(port As IO.Ports.SerialPort) As Byte()
+        Dim f As New List(Of Byte)
+        For i As Integer = 0 To 2 : f.Add(CByte(port.ReadByte())) : Next
+        For i As Integer = 0 To f(1) : f.Add(CByte(port.ReadByte())) : Next
+        Return f.ToArray()
+    End Function
+
+    ''' <summary>Writes one answer frame with its checksum.</summary>
+    Private Shared Sub Answer(port As IO.Ports.SerialPort, cmd As Byte, ParamArray data As Byte())
+        Dim f = {cmd, CByte(data.Length), CByte(0)}.Concat(data).ToList()
+        f.Add(CByte(f.Skip(1).Sum(Function(b) CInt(b)) And &HFF))
+        port.Write(f.ToArray(), 0, f.Count)
+    End Sub
+
+    ''' <summary>
+    ''' The test is the unit for a whole LogAll: each node's request names that node and gets an
+    ''' empty log, until the last node, whose transfer is cancelled: the stop request names it too.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelDuringTheLastNodeStopsThatNode()
+        Dim cc As New CollectControl, nodes = {0, 5, 6, 7, 1, 2, 3, 4}
+        Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
+            port.Open()
+            Dim session = Tasks.Task.Run(Function() Run(New FailRecords, CollectControl.Process.LogAll, -1, cc:=cc))
+            For n As Integer = 0 To nodes.Length - 1
+                Request(port) : Answer(port, &HF0, 5)
+                Dim req = Request(port)
+                Assert.Equal(nodes(n), CInt(req(4)))
+                Answer(port, req(0) Or &HF0, 0, 0, 0, nodes(n), 0, If(n < nodes.Length - 1, 0, 1))
+                If n < nodes.Length - 1 Then Answer(port, req(0) Or &HF0, &HFF)
+            Next
+            Tasks.Task.Run(AddressOf cc.ExecStop)
+            Assert.Equal(New Byte() {&H32, 3, 0, 1, 4, 0, 8}, Request(port))
+            Answer(port, &HF2, &HFF)
+            Assert.Equal(CollectControl.Process.Cancel, CType(session.Result, CollectControl.CompletedEventArgs).Code)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub WrongChecksumFails()

@@ -130,10 +130,10 @@ Public Class FormLogTests
     End Sub
 
     <Fact>
-    Public Sub MainUnitReadKeepsTheChannelLists()
+    Public Sub MainUnitReadKeepsTheOtherLists()
         Unit(5)
-        Play(Sub(f) f.ButtonCH.PerformClick(), Sub(f) f.ButtonMain.PerformClick(),
-             Sub(f) Assert.Equal({2, 0, 2}, {f.ViewPORT.Rows.Count, f.ViewSTBD.Rows.Count, f.ViewCH1.Rows.Count}))
+        Play(Sub(f) f.ButtonLog.PerformClick(), Sub(f) f.ButtonMain.PerformClick(),
+             Sub(f) Assert.Equal({2, 1, 2}, {f.ViewPORT.Rows.Count, f.ViewSTBD.Rows.Count, f.ViewCH1.Rows.Count}))
     End Sub
 
     <Fact>
@@ -159,10 +159,10 @@ Public Class FormLogTests
     <Fact>
     Public Sub ReturnedLogReplacesTheLists()
         Unit(5)
-        Play(Sub(f) f.ButtonLog.PerformClick(), Sub(f) Pick(f.ComboRetCH, "CH1"), Sub(f) f.ButtonRetCH.PerformClick(),
+        Play(Sub(f) f.ButtonLog.PerformClick(), Sub(f) Pick(f.ComboRetCH, "PORT"), Sub(f) f.ButtonRetCH.PerformClick(),
              Sub(f)
                  Assert.True(f.GroupRet.Visible)
-                 Assert.Equal({2, 0, 0}, {f.ViewCH1.Rows.Count, f.ViewPORT.Rows.Count, f.ViewCH2.Rows.Count})
+                 Assert.Equal({2, 0, 0}, {f.ViewPORT.Rows.Count, f.ViewSTBD.Rows.Count, f.ViewCH1.Rows.Count})
              End Sub)
     End Sub
 
@@ -185,11 +185,12 @@ Public Class FormLogTests
     End Sub
 
     <Fact>
-    Public Sub SAFilterNarrowsTheConnectedList()
+    Public Sub SAFilterNarrowsEveryUnitList()
         Unit(5)
         Play(Sub(f) f.ButtonLog.PerformClick(), Sub(f) Pick(f.ComboListSA, "ACT-B5"),
              Sub(f)
                  Assert.Equal({"120:00|-|ACT-B5"}, Rows(f.ViewPORT))
+                 Assert.Empty(Rows(f.ViewSTBD))
                  Assert.Equal({"SelectAll", "ACT-B4", "ACT-B5", "ACT-B6"}, f.ComboListSA.Items.Cast(Of KeyValuePair(Of Integer, String))().Select(Function(p) p.Value))
              End Sub)
     End Sub
@@ -215,6 +216,18 @@ Public Class FormLogTests
                  f.ButtonList.PerformClick()
                  Assert.True(f.PanelList.Visible And Not f.PanelLog.Visible)
                  Assert.True(f.ViewPORT.Rows(0).Selected)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DetailSAWithoutARecordOfTheNodeShowsNone()
+        Unit(5)
+        Play(Sub(f) f.ButtonLog.PerformClick(), Sub(f) f.ViewPORT.CurrentCell = f.ViewPORT.Rows(1).Cells(0),
+             Sub(f) f.ButtonDetail.PerformClick(), Sub(f) Pick(f.ComboLogSA, "ACT-B6"),
+             Sub(f)
+                 Assert.Equal({"0 / 0 / 3", "0"}, {f.LabelCounter.Text, f.ViewSystem.Rows.Count.ToString()})
+                 Pick(f.ComboLogSA, "ACT-B4")
+                 Assert.Equal("Action|ACT-B4", Rows(f.ViewSystemR)(2))
              End Sub)
     End Sub
 
@@ -255,6 +268,7 @@ Public Class FormLogTests
              Sub(f) f.ButtonDetail.PerformClick(), Sub(f) f.ButtonSave.PerformClick())
         Using book As New ClosedXML.Excel.XLWorkbook(Directory.GetFiles(Out, "KE-6XG_LogAll_*.xlsx").Single())
             Assert.Equal("KE7AB-12345", book.Worksheet(1).Cell(8, 2).GetString())
+            Assert.InRange(CDate(book.Worksheet(1).Cell("H1").Value), Now.AddMinutes(-2), Now)
         End Using
     End Sub
 
