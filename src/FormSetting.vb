@@ -65,8 +65,8 @@ Public Class FormSetting
         Dim i As Integer                                    '添え字
 
         Results = Nothing
-        ' Rows are added only on the first successful Information read of this form instance.
-        ' Later reads refresh columns 1 and 2 only.
+        ' Rows are added on the first successful Information read of this form instance and after
+        ' a system change. Other reads refresh columns 1 and 2 only.
         InitializeFlag = False
 
         '言語設定
@@ -555,8 +555,9 @@ Public Class FormSetting
             '取得成功
             Me.Results = eventArgs.Results
 
-            ' Rows are created once per form instance. InitializeFlag is set here even when the
-            ' system code is unknown and no rows were built.
+            ' Rows are created on the first read of this form instance and again after a system
+            ' change. InitializeFlag is set here even when the system code is unknown and no rows
+            ' were built.
             If InitializeFlag = False Then
 
                 'システムコード判定
@@ -713,6 +714,12 @@ Public Class FormSetting
                eventArgs.Code = CollectControl.Process.Serial Or
                eventArgs.Code = CollectControl.Process.UserInit Or
                eventArgs.Code = CollectControl.Process.SetSystem Then
+
+            ' A new system has other rows, so they are built again by the read that follows.
+            If eventArgs.Code = CollectControl.Process.SetSystem Then
+                InitializeFlag = False
+                ViewSetting.Rows.Clear()
+            End If
 
             ' Complete is called here only if the timer has already ticked. If it has not,
             ' TimerWait_Tick calls Complete when it fires, because ExecFlag is cleared at the end

@@ -62,6 +62,7 @@ Public Module Kernel32Ini
     End Function
 
     ' Creates the file, the section or the key as needed; an existing key's value is replaced in place.
+    ' Returns 0 when the file cannot be written, as the Windows function does.
     Public Function WritePrivateProfileString(section As String, key As String, value As String, fileName As String) As Integer
         Dim lines = ReadLines(fileName)
         Dim i As Integer = KeyLine(lines, section, key)
@@ -72,7 +73,11 @@ Public Module Kernel32Ini
             If s Is Nothing Then lines.Add("[" & section & "]") : s = New List(Of Integer) From {lines.Count - 1}
             lines.Insert(s.Last() + 1, key & "=" & value)
         End If
-        IO.File.WriteAllLines(fileName.Replace("\", "/"), lines)
+        Try
+            IO.File.WriteAllLines(fileName.Replace("\", "/"), lines)
+        Catch ex As Exception
+            Return 0
+        End Try
         Return 1
     End Function
 End Module

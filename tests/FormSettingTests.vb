@@ -248,6 +248,7 @@ Public Class FormSettingTests
         Assert.Equal({"False True", LogMessages.SettingOK}, Seen)
         Assert.Equal("8", State("System"))
         Assert.Equal(Label(8), Shown.Last())
+        Assert.Equal(Decoded().Rows.Cast(Of Data.DataRow)().Select(Function(r) CStr(r("item")) & "|" & CStr(r("value"))).ToArray(), Column(0).Zip(Column(2), Function(a, b) a & "|" & b).ToArray())
     End Sub
 
     <Fact>
@@ -261,6 +262,7 @@ Public Class FormSettingTests
         Assert.Equal({Label(0), LogMessages.SettingOK}, Seen)
         Assert.Equal("7", State("System"))
         Assert.Equal(Label(7), Shown.Last())
+        Assert.Equal(12, Shown.Length - 1)
     End Sub
 
     <Fact>

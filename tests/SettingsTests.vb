@@ -135,6 +135,8 @@ Public Class SettingsTests
             ' The tool's own INI is refused as a target, spelled as the dialog gives it here.
             Assert.Equal(2, Answer(ini.Replace("\", "/"), AddressOf cs.SaveConfigSettings))
             Assert.Equal(saved, IO.File.ReadAllText(ini))
+            ' A file that cannot be written: the INI functions answer 0 and the save goes on.
+            Assert.Equal(0, Answer("/proc/setv-test.ini", AddressOf cs.SaveConfigSettings))
             ' An unknown system: no save dialog, and a chosen file is not read.
             SysCode = 1
             Assert.Equal(1, cs.SaveConfigSettings())

@@ -5,7 +5,9 @@
 ''' Options: -port PATH (required), -system CODE (5), -records FILE.dat (256-byte rows, each a
 ''' whole F1/F2 frame; byte 6 the node code, which is also the node number that requests name),
 ''' -node CODE (connected node, 0), -delay MS (pause before each log frame, 0),
-''' -state FILE (system, memory bytes, serial code and record count, written after each change).
+''' -state FILE (system, memory bytes, serial code and record count, written after each change),
+''' -usage SEC and -operation SEC (the usage and operation meters at start, 0; both count the
+''' seconds since the stand-in started and are what Information 1 answers).
 ''' </summary>
 Module UnitStandIn
     Private Port As IO.Ports.SerialPort
@@ -19,6 +21,9 @@ Module UnitStandIn
     Private Memory As Byte() = CType(Defaults.Clone(), Byte())
     Private Serial As String = ""
     Private Pending As New Queue(Of Byte())
+    Private ReadOnly Started As Date = Now
+    Private UsageStart As UInteger = 0
+    Private OperationStart As UInteger = 0
 
     Sub Main(args As String())
         Dim opt As New Dictionary(Of String, String)
@@ -29,6 +34,8 @@ Module UnitStandIn
         If opt.ContainsKey("node") Then ConnectedNode = CByte(opt("node"))
         If opt.ContainsKey("delay") Then Delay = CInt(opt("delay"))
         If opt.ContainsKey("state") Then StatePath = opt("state")
+        If opt.ContainsKey("usage") Then UsageStart = CUInt(opt("usage"))
+        If opt.ContainsKey("operation") Then OperationStart = CUInt(opt("operation"))
         If opt.ContainsKey("records") Then
             Dim all As Byte() = File.ReadAllBytes(opt("records"))
             For p As Integer = 0 To all.Length - 256 Step 256
@@ -104,7 +111,8 @@ Module UnitStandIn
                 Send(&HF9, 0)
             Case &H34
                 If f(3) = 1 Then
-                    Send(&HF4, 1, &H10, &HE, 0, 0, &H20, &H1C, 0, 0)
+                    Dim up As UInteger = CUInt(Math.Floor((Now - Started).TotalSeconds))
+                    Send(&HF4, {CByte(1)}.Concat(BitConverter.GetBytes(UsageStart + up)).Concat(BitConverter.GetBytes(OperationStart + up)).ToArray())
                 ElseIf f(3) = 2 Then
                     Send(&HF4, {CByte(2)}.Concat(Operate.Take(4)).Concat(Memory.Take(4)).ToArray())
                 Else
