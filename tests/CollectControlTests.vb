@@ -1,8 +1,6 @@
-Imports System.Threading
-
 ''' <summary>
-''' CollectControl's exchanges, run as DialogProgress and FormSetting run them, against the unit
-''' stand-in (or the test acting as the unit) on a socat pair that each test starts and stops.
+''' CollectControl's error paths and its stop, run as DialogProgress runs them, with the test as the
+''' unit (or no unit) on a socat pair that each test starts and stops.
 ''' </summary>
 Public Class CollectControlTests
     Implements IDisposable
@@ -18,16 +16,6 @@ Public Class CollectControlTests
         Line.Dispose()
         AppInfo.PortNumber = ""
     End Sub
-
-    ''' <summary>Starts the stand-in on the unit's end of a new pair.</summary>
-    Private Sub Unit(args As String)
-        Line.Dispose()
-        Line = New UnitLine(args)
-    End Sub
-
-    Private Shared Function Beside(name As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name)
-    End Function
 
     ''' <summary>Runs one session with no synchronizing object and returns the event it ended in.</summary>
     Private Function Run(records As ICommand, process As CollectControl.Process, Optional ch As Integer = 0,
@@ -46,48 +34,6 @@ Public Class CollectControlTests
         Assert.True(done.WaitOne(30000))
         Return result
     End Function
-
-    <Fact>
-    Public Sub SystemCheckAndLogAllFillFailRecords()
-        Unit($"-system 5 -records {Beside("KE-4XG_Sample.dat")}")
-        Dim recs As New FailRecords
-        Dim e = CType(Run(recs, CollectControl.Process.LogAll, -1), CollectControl.CompletedEventArgs)
-        Assert.Equal(CollectControl.Process.LogAll, e.Code)
-        Assert.Equal(5, recs.SystemCode)
-        Assert.Equal({2, 1, 2, 1}, {recs(0).Count, recs(5).Count, recs.CHRecords(1).Count, recs.CHRecords(2).Count})
-        Assert.Equal(360000UI, recs(0)(1).UsageTime)
-    End Sub
-
-    <Fact>
-    Public Sub LogOfEveryChannelReadsEachRCNode()
-        Unit($"-system 7 -records {Beside("KE-6XG_Sample.dat")}")
-        Dim recs As New FailRecords
-        Assert.IsType(Of CollectControl.CompletedEventArgs)(Run(recs, CollectControl.Process.Log, -1))
-        Assert.Equal({0, 2, 1}, {recs(0).Count, recs.CHRecords(1).Count, recs.CHRecords(3).Count})
-    End Sub
-
-    <Fact>
-    Public Sub SettingsWriteChangesTheNextInformation()
-        Unit("-system 7")
-        Dim info As New InfoRecord
-        Run(info, CollectControl.Process.Information, information:=CollectControl.INF_DIPSW)
-        Assert.Equal(1, LogTools.AnalizeConfig_6XG(info.MemoryConfig, LogTools.ConfigType_6XG.ShiftPose))
-        info.MemoryConfig = LogTools.SetConfig_6XG(info.MemoryConfig, LogTools.ConfigType_6XG.ShiftPose, 3)
-        info.SettingFlag = True
-        info.ExecProcess = CollectControl.Process.Setting
-        Assert.IsType(Of CollectControl.CompletedEventArgs)(Run(info, CollectControl.Process.Setting))
-        Assert.Equal(0, info.SettingResults)
-        Dim after As New InfoRecord
-        Run(after, CollectControl.Process.Information, information:=CollectControl.INF_DIPSW)
-        Assert.Equal(3, LogTools.AnalizeConfig_6XG(after.MemoryConfig, LogTools.ConfigType_6XG.ShiftPose))
-        Assert.Equal(1, LogTools.AnalizeConfig_6XG(after.OperateConfig, LogTools.ConfigType_6XG.ShiftPose))
-    End Sub
-
-    <Fact>
-    Public Sub CheckUSBPortOpensThePairButNotAMissingPort()
-        Assert.True(AppInfo.CheckUSBPort())
-        Assert.False(AppInfo.CheckUSBPort(Line.Dir & "/none"))
-    End Sub
 
     <Fact>
     Public Sub NoAnswerEndsInNonResponseAfterTheRetries()

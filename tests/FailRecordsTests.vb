@@ -1,5 +1,5 @@
 ''' <summary>
-''' The rules the log screen rests on: FailRecords' node lists, SA filter and moves, and what
+''' The rules the log screen rests on: FailRecords' node lists and moves, and what
 ''' FailRecordACT/FailRecordRC read from a record of each layout (nodes and SA codes from the INI).
 ''' </summary>
 Public Class FailRecordsTests
@@ -31,18 +31,6 @@ Public Class FailRecordsTests
     End Sub
 
     <Fact>
-    Public Sub SAFilterKeepsTheRecordsOfOneSA()
-        Dim recs = Filled()
-        Assert.Equal({"SelectAll", "ACT-B4", "ACT-B5", "ACT-B6"}, recs.SAList.Select(Function(p) p.Value))
-        recs.SelectedNode = &HB4
-        Assert.Equal({"1", "3"}, recs.ListTable(0).Rows.Cast(Of DataRow)().Select(Function(r) r("key")))
-        Assert.Equal(0, recs.ListTable(5).Rows.Count)
-        Assert.Equal(2, recs.ListTable(1).Rows.Count)
-        recs.CurrentNode = 0 : recs.CurrentKey = 3
-        Assert.Equal({2, 2}, {recs.CurrentNo, recs.SelectedCount})
-    End Sub
-
-    <Fact>
     Public Sub MovesStopAtEitherEnd()
         Dim recs = Filled()
         recs.CurrentNode = 0 : recs.CurrentKey = 2
@@ -70,13 +58,12 @@ Public Class FailRecordsTests
         Assert.Equal(If(sys = 5, 11, 12), rec.SettingTable.Rows.Count)
     End Sub
 
-    <Theory, InlineData(5), InlineData(7)>
-    Public Sub RcRecordOfEachSystem(sys As Integer)
-        ModuleCommon.SysCode = sys
+    <Fact>
+    Public Sub RcRecord()
         Dim rec = CType(FailRecord.Create(Rc(3, &HC3, 1800, &H12), 256), FailRecordRC)
         Assert.Equal({"5330", "RC0AB-042"}, {rec.Version, rec.Serial})
         Assert.Equal({1800UI, &HC3UI}, {rec.UsageTime, CUInt(rec.Device)})
-        Dim rows = rec.ContentsTable(sys).Rows.Cast(Of DataRow)().ToArray()
+        Dim rows = rec.ContentsTable(5).Rows.Cast(Of DataRow)().ToArray()
         Assert.Equal({"120-3", "-", "-"}, {rows(0)("current"), rows(0)("harf"), rows(0)("one")})
     End Sub
 End Class

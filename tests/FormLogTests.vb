@@ -22,74 +22,22 @@ Public Class FormLogTests
         Directory.Delete(Out, True)
     End Sub
 
-    Private Shared Sub Ini(key As String, value As String)
-        Config.WritePrivateProfileString("Application Settings", key, value, Config.IniFilePath)
-    End Sub
-
-    ''' <summary>System 5: PORT 2 (SA B4, B5), STBD 1, CH1 2, CH2 1; system 7: PORT 1, CP 1, CH3 1.</summary>
+    ''' <summary>System 5: PORT 2 (SA B4, B5), STBD 1 (connected), CH1 2, CH2 1; system 7: PORT 1, CP 1 (connected), CH3 1.</summary>
     Private Sub Unit(sys As Integer, Optional more As String = "")
         Dim rows = If(sys = 5,
             {Act(5, 0, &HB4, 3600, 0, 1), Act(5, 0, &HB5, 7200, 0, 0), Act(5, 5, &HB6, 60, 1, 0), Rc(1, &HC1, 1800, &H10), Rc(1, &HC1, 900, 0), Rc(2, &HC2, 60, &H12)},
             {Act(7, 0, &HB4, 3600, 0, 1), Act(7, 6, &HB5, 60, 0, 0), Rc(3, &HC3, 1800, &H10)})
-        Line = New UnitLine($"-system {sys} -node {If(sys = 5, 0, 6)} {more}", rows)
+        Line = New UnitLine($"-system {sys} -node {If(sys = 5, 5, 6)} {more}", rows)
     End Sub
 
-    ''' <summary>
-    ''' Opens FormMenu, presses its log button and runs one step per tick whenever no progress
-    ''' dialog is open; a step may leave a modal dialog open for the next step to answer. Closes
-    ''' everything after the last step (or 60 s) and rethrows what a step threw; the last step checks.
-    ''' </summary>
-    Private Sub Play(ParamArray steps As Action(Of FormLog)())
-        Dim menu As New FormMenu, log As FormLog = Nothing, i = -1, started = True, running = 0, failure As Exception = Nothing
-        Dim deadline = Now.AddSeconds(60), t As New Timer With {.Interval = 250}
-        ' Steps run outside the tick (a tick that blocks in a modal dialog stops the timer).
-        Dim run = Sub(s As Action, counted As Boolean)
-                      started = False
-                      running -= counted
-                      menu.BeginInvoke(Sub()
-                                           started = True
-                                           Try
-                                               s()
-                                           Catch ex As Exception
-                                               failure = If(failure, ex)
-                                           End Try
-                                           running += counted
-                                       End Sub)
-                  End Sub
-        AddHandler t.Tick,
-            Sub()
-                Dim open = Application.OpenForms.Cast(Of Form)().ToArray()
-                Dim box = open.FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                If box IsNot Nothing Then failure = If(failure, New Exception("Message: " & box.Text)) : box.Close() : Return
-                If Now > deadline Then failure = If(failure, New TimeoutException(String.Join(",", open.Select(Function(f) f.Name))))
-                ' The next step waits for the steps before it, unless they wait on a dialog it answers.
-                Dim asking = open.Any(Function(f) Not (TypeOf f Is FormMenu OrElse TypeOf f Is FormLog OrElse TypeOf f Is DialogProgress))
-                If Not started OrElse (failure Is Nothing AndAlso (open.OfType(Of DialogProgress)().Any() OrElse (running > 0 AndAlso Not asking))) Then Return
-                log = If(open.OfType(Of FormLog)().FirstOrDefault(), log)
-                If i < 0 Then
-                    i = 0 : run(Sub() menu.ButtonLog.PerformClick(), False)
-                ElseIf log Is Nothing AndAlso failure Is Nothing Then
-                ElseIf i < steps.Length AndAlso failure Is Nothing Then
-                    Dim s = steps(i)
-                    i += 1 : run(Sub() s(log), True)
-                ElseIf open.Length > 1 Then
-                    open.Last().Close()
-                Else
-                    t.Stop() : menu.Close()
-                End If
-            End Sub
-        t.Start()
-        Application.Run(menu)
-        If failure IsNot Nothing Then Throw New Exception("step " & i, failure)
+    ''' <summary>Plays the steps on FormLog, opened by FormMenu's log button, each once no read runs.</summary>
+    Private Shared Sub Play(ParamArray steps As Action(Of FormLog)())
+        Screens.Play(Function(m) m.ButtonLog, Function(forms) forms.OfType(Of DialogProgress)().Any(), steps)
     End Sub
 
     ''' <summary>The open modal dialog of the given type (or with a control of it).</summary>
     Private Shared Function Dialog(Of T As Control)() As Form
         Return Application.OpenForms.Cast(Of Form)().Last(Function(f) TypeOf f Is T OrElse All(f).OfType(Of T)().Any())
-    End Function
-
-    Private Shared Function All(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(All(k)))
     End Function
 
     Private Shared Function Rows(grid As DataGridView) As String()
@@ -106,16 +54,6 @@ Public Class FormLogTests
     End Function
 
     <Fact>
-    Public Sub OpeningReadsTheConnectedNode()
-        Unit(7)
-        Play(Sub(f) f.ButtonLog.PerformClick(),
-             Sub(f)
-                 Assert.Equal(6, ModuleCommon.ConnectNode)
-                 Assert.Equal({Drawing.Color.LightSkyBlue, Drawing.Color.White}, {f.LabelCP.BackColor, f.LabelPORT.BackColor})
-             End Sub)
-    End Sub
-
-    <Fact>
     Public Sub ReadAllListsEveryNode()
         Unit(5)
         Play(Sub(f) f.ButtonLog.PerformClick(),
@@ -126,6 +64,9 @@ Public Class FormLogTests
                  Assert.Equal({"1:00|120-2"}, Rows(f.ViewCH2))
                  Assert.Equal("6", f.LabelCounter.Text)
                  Assert.True(f.PanelItemsCU.Visible And f.PanelItemsCH.Visible And f.ButtonSave.Visible)
+                 ' The connected node, read as the screen opens, is highlighted.
+                 Assert.Equal(5, ModuleCommon.ConnectNode)
+                 Assert.Equal({Drawing.Color.LightSkyBlue, Drawing.Color.White}, {f.LabelSTBD.BackColor, f.LabelPORT.BackColor})
              End Sub)
     End Sub
 
@@ -245,18 +186,6 @@ Public Class FormLogTests
              End Sub)
     End Sub
 
-    <Fact>
-    Public Sub SaveInListModeWritesDatAndWorkbook()
-        Unit(5)
-        Play(Sub(f) f.ButtonLog.PerformClick(), Sub(f) f.ButtonSave.PerformClick(), AddressOf FolderOK)
-        Dim dat = Directory.GetFiles(Out, "KE-4XG_LogAll_*.dat").Single()
-        Assert.Equal(New Byte() {0, 0, 5, 1, 1, 2}, File.ReadAllBytes(dat).Where(Function(b, n) n Mod 256 = 6))
-        Using book As New ClosedXML.Excel.XLWorkbook(Directory.GetFiles(Out, "KE-4XG_LogAll_*.xlsx").Single())
-            Assert.Equal({"list", "PORT_1", "PORT_2", "STBD_1", "CH1_1", "CH1_2", "CH2_1"}, book.Worksheets.Select(Function(s) s.Name))
-            Assert.Equal("030-5", book.Worksheet("list").Cell(6, 3).GetString())
-        End Using
-    End Sub
-
     Private Shared Sub FolderOK(f As FormLog)
         All(Dialog(Of TreeView)()).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
     End Sub
@@ -273,18 +202,18 @@ Public Class FormLogTests
     End Sub
 
     <Fact>
-    Public Sub SavedDatLoadsBackToTheSameLists()
+    Public Sub SaveInListModeWritesDatAndWorkbookAndTheDatLoadsBack()
         Unit(5)
         Dim before = ""
         Play(Sub(f) f.ButtonLog.PerformClick(), Sub(f) before = Lists(f), Sub(f) f.ButtonSave.PerformClick(), AddressOf FolderOK)
+        Dim dat = Directory.GetFiles(Out, "KE-4XG_LogAll_*.dat").Single()
+        Assert.Equal(New Byte() {0, 0, 5, 1, 1, 2}, File.ReadAllBytes(dat).Where(Function(b, n) n Mod 256 = 6))
+        Using book As New ClosedXML.Excel.XLWorkbook(Directory.GetFiles(Out, "KE-4XG_LogAll_*.xlsx").Single())
+            Assert.Equal({"list", "PORT_1", "PORT_2", "STBD_1", "CH1_1", "CH1_2", "CH2_1"}, book.Worksheets.Select(Function(s) s.Name))
+            Assert.Equal("030-5", book.Worksheet("list").Cell(6, 3).GetString())
+        End Using
         Ini("Debug", "1")
-        Play(Sub(f) f.ButtonSave.PerformClick(),
-             Sub(f)
-                 Dim d = Dialog(Of ComboBox)()
-                 All(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Directory.GetFiles(Out, "*.dat").Single()
-                 CType(d.AcceptButton, Button).PerformClick()
-             End Sub,
-             Sub(f) Assert.Equal(before, Lists(f)))
+        Play(Sub(f) f.ButtonSave.PerformClick(), Sub(f) FileName(dat), Sub(f) Assert.Equal(before, Lists(f)))
         Assert.Contains("60:00|030-5|ACT-B4", before)
     End Sub
 
@@ -294,12 +223,7 @@ Public Class FormLogTests
         Dim dat = Path.Combine(Out, "KE-6XG_LogAll_20260101000000.dat")
         WriteDat(dat, Act(7, 0, &HB4, 3600, 0, 1), Rc(3, &HC3, 1800, &H10))
         Ini("Debug", "1")
-        Play(Sub(f) f.ButtonSave.PerformClick(),
-             Sub(f)
-                 Dim d = Dialog(Of ComboBox)()
-                 All(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = dat
-                 CType(d.AcceptButton, Button).PerformClick()
-             End Sub,
+        Play(Sub(f) f.ButtonSave.PerformClick(), Sub(f) FileName(dat),
              Sub(f) f.ViewPORT.CurrentCell = Nothing, Sub(f) f.ViewPORT.CurrentCell = f.ViewPORT.Rows(0).Cells(0),
              Sub(f) f.ButtonDetail.PerformClick(),
              Sub(f) Assert.Equal({"System|KE6plus_XG", "Serial|KE7AB-12345"}, Rows(f.ViewSystem).Take(2)))

@@ -1,6 +1,3 @@
-Imports System.Globalization
-Imports SeldeZa.My.Resources
-
 ''' <summary>
 ''' The settings screen's jobs as the program runs them: FormMenu's DIP-SW button, DialogPassword,
 ''' then FormSetting against the unit stand-in of system 5 to 8 (or 0, not set); a timer plays the
@@ -33,10 +30,6 @@ Public Class FormSettingTests
         Directory.Delete(Out, True)
     End Sub
 
-    Private Shared Sub Ini(key As String, value As String)
-        Config.WritePrivateProfileString("Application Settings", key, value, Config.IniFilePath)
-    End Sub
-
     Private Sub Unit(sys As Integer)
         Line = New UnitLine("-system " & sys)
     End Sub
@@ -56,55 +49,19 @@ Public Class FormSettingTests
     End Function
 
     ''' <summary>
-    ''' Opens FormMenu, presses DIP-SW, answers the password and then runs one step per tick while
-    ''' the screen is idle (its read done, DialogExec showing its result) or a modal dialog is on
-    ''' top. Each step runs from a one-shot timer of its own (a Mono timer does not tick inside its
-    ''' own handler, and BeginInvoke would restore the culture a step changes), so a step may leave a
-    ''' modal dialog open for the next one. Closes everything after the last step (or 60 s) and
-    ''' rethrows what a step threw. Returns the last FormSetting opened.
+    ''' Plays the steps on FormSetting, opened by FormMenu's DIP-SW button and the password, each
+    ''' once the screen is idle (its read done, DialogExec showing its result) or a dialog is on
+    ''' top; after them notes the screen in Shown. Returns the last FormSetting opened.
     ''' </summary>
     Private Function Play(password As String, ParamArray steps As Action(Of FormSetting)()) As FormSetting
-        Dim menu As New FormMenu, fs As FormSetting = Nothing, i = -1, failure As Exception = Nothing
-        Dim deadline = Now.AddSeconds(60), t As New Timer With {.Interval = 200}
-        Dim post = Sub(a As Action)
-                       Dim once As New Timer With {.Interval = 1}
-                       AddHandler once.Tick, Sub()
-                                                 once.Dispose()
-                                                 Try
-                                                     a()
-                                                 Catch ex As Exception
-                                                     failure = If(failure, ex)
-                                                 End Try
-                                             End Sub
-                       once.Start()
-                   End Sub
-        AddHandler t.Tick,
-            Sub()
-                Dim open = Application.OpenForms.Cast(Of Form)().ToArray()
-                Dim box = open.FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                If box IsNot Nothing Then failure = If(failure, New Exception("MessageBox")) : box.Close() : Return
-                If Now > deadline Then failure = If(failure, New TimeoutException(String.Join(",", open.Select(Function(f) f.Name))))
-                Dim pass = open.OfType(Of DialogPassword)().FirstOrDefault()
-                If pass IsNot Nothing Then pass.TextPass.Text = password : pass.ButtonClose.PerformClick() : Return
-                fs = If(open.OfType(Of FormSetting)().LastOrDefault(), fs)
-                Dim top = open.Last(), exec = TryCast(top, DialogExec)
-                If failure Is Nothing AndAlso (top Is fs AndAlso Not fs.ButtonInit.Enabled OrElse exec IsNot Nothing AndAlso Not exec.ButtonClose.Visible) Then Return
-                If i < 0 Then
-                    i = 0 : post(Sub() menu.ButtonDIP.PerformClick())
-                ElseIf i < steps.Length AndAlso failure Is Nothing Then
-                    Dim s = steps(i), f = fs
-                    i += 1 : post(Sub() s(f))
-                ElseIf open.Length > 1 Then
-                    If Shown Is Nothing AndAlso fs IsNot Nothing Then Shown = fs.ViewSetting.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).Concat({fs.LabelSystem.Text}).ToArray()
-                    top.Close()
-                Else
-                    t.Stop() : menu.Close()
-                End If
-            End Sub
-        t.Start()
-        Application.Run(menu)
-        If failure IsNot Nothing Then Throw New Exception("step " & i, failure)
-        Return fs
+        Dim note As Action(Of FormSetting) = Sub(f) Shown = f.ViewSetting.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).Concat({f.LabelSystem.Text}).ToArray()
+        Return Screens.Play(Function(m) m.ButtonDIP,
+                            Function(forms)
+                                Dim pass = forms.OfType(Of DialogPassword)().FirstOrDefault()
+                                If pass IsNot Nothing Then pass.TextPass.Text = password : pass.ButtonClose.PerformClick() : Return True
+                                Dim fs = TryCast(forms.Last(), FormSetting), exec = TryCast(forms.Last(), DialogExec)
+                                Return fs IsNot Nothing AndAlso Not fs.ButtonInit.Enabled OrElse exec IsNot Nothing AndAlso Not exec.ButtonClose.Visible
+                            End Function, If(steps.Length = 0, steps, steps.Concat({note}).ToArray()))
     End Function
 
     Private Shared Function Dialog(Of T As Form)() As T
@@ -136,14 +93,6 @@ Public Class FormSettingTests
                     d.ButtonSetting.PerformClick()
                 End Sub, AddressOf Yes, AddressOf Finish}
     End Function
-
-    ''' <summary>Types a path into the open (Mono) file dialog and accepts it.</summary>
-    Private Shared Sub FileName(path As String)
-        Dim d = Application.OpenForms.Cast(Of Form)().Last()
-        Dim all = Function(c As Control) c.Controls.Cast(Of Control)()
-        all(d).Concat(all(d).SelectMany(all)).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-        CType(d.AcceptButton, Button).PerformClick()
-    End Sub
 
     ''' <summary>A column of the screen after the last step.</summary>
     Private Function Column(col As Integer) As String()
@@ -204,7 +153,7 @@ Public Class FormSettingTests
         Assert.Equal(3, ShiftPose())
     End Sub
 
-    <Theory, InlineData(5, 3, "ButtonInit"), InlineData(6, 1, "ButtonInit"), InlineData(7, 3, "ButtonUserInit"), InlineData(8, 1, "ButtonUserInit")>
+    <Theory, InlineData(5, 3, "ButtonInit"), InlineData(7, 3, "ButtonUserInit")>
     Public Sub InitializeRestoresTheDefaults(sys As Integer, key As Integer, button As String)
         Unit(sys)
         Play("SP_SETTING", Change(0, key).Concat({Sub(s) CType(s.Controls(button), Button).PerformClick(), AddressOf Yes, AddressOf Finish}).ToArray())

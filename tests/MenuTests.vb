@@ -7,37 +7,6 @@ Public Class MenuTests
         File.WriteAllText(SeldeZa.Config.IniFilePath, Saved)
     End Sub
 
-    Private Shared Sub Ini(key As String, value As String)
-        SeldeZa.Config.WritePrivateProfileString("Application Settings", key, value, SeldeZa.Config.IniFilePath)
-    End Sub
-
-    ''' <summary>
-    ''' Runs work, which opens modal dialogs, while a timer answers them: step i is handed the
-    ''' topmost form and returns the action to queue on it, or Nothing while that form is not its one.
-    ''' </summary>
-    Private Shared Sub Answering(work As Action, ParamArray steps As Func(Of Form, Action)())
-        Dim i As Integer = 0, deadline = Now.AddSeconds(30)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   Dim top = Application.OpenForms.Cast(Of Form)().Last()
-                                   Dim act = If(i < steps.Length, steps(i)(top), Nothing)
-                                   If act IsNot Nothing Then
-                                       i += 1 : top.BeginInvoke(act)
-                                   ElseIf Now > deadline AndAlso Not TypeOf top Is SeldeZa.FormMenu Then
-                                       top.Close()
-                                   End If
-                               End Sub
-            t.Start()
-            work()
-        End Using
-        Assert.Equal(steps.Length, i)
-    End Sub
-
-    ''' <summary>A step that acts on the topmost form when it is a T (and ready).</summary>
-    Private Shared Function Answer(Of T As Form)(act As Action(Of T), Optional ready As Func(Of T, Boolean) = Nothing) As Func(Of Form, Action)
-        Return Function(f) If(TypeOf f Is T AndAlso (ready Is Nothing OrElse ready(CType(f, T))), CType(Sub() act(CType(f, T)), Action), Nothing)
-    End Function
-
     ''' <summary>
     ''' The menu starts with the program's title and version, and bits 0, 1 and 2 of the INI's
     ''' Processing value hide the log and switch buttons and show the serial button.

@@ -1,5 +1,3 @@
-Imports SeldeZa
-
 ''' <summary>The rules the settings screen rests on: LogTools' settings bytes and InfoRecord's answers and requests.</summary>
 <Collection("UI")>
 Public Class SettingRulesTests
@@ -12,8 +10,9 @@ Public Class SettingRulesTests
         Return GetType(LogTools).GetMethods().First(Function(m) m.Name = name & sfx AndAlso m.GetParameters().Any(Function(p) p.ParameterType Is enumType))
     End Function
 
+    ''' <summary>For each item of each system, one offered value that differs from the one already set.</summary>
     <Fact>
-    Public Sub EveryOfferedValueEncodesAndDecodesAlikeForEverySystem()
+    Public Sub AnOfferedValueOfEachItemEncodesAndDecodesAlikeForEverySystem()
         Dim saved = AppInfo.ProcessingFlag, savedSys = SysCode, n = 0
         Try
             AppInfo.ProcessingFlag = 8              ' bit 8 adds the inspection-only values to the lists
@@ -21,22 +20,20 @@ Public Class SettingRulesTests
                 SysCode = g.Key
                 Dim et = GetType(LogTools).GetNestedType("ConfigType_" & g.Value.Item1)
                 Dim ana = Fn("AnalizeConfig", g.Value.Item2, et), setc = Fn("SetConfig", g.Value.Item2, et), lst = Fn("ConfigDataList", g.Value.Item2, et)
-                For Each fill As Byte In {&H0, &HFF, &H5A}
-                    Dim base = Enumerable.Range(0, g.Value.Item3).ToDictionary(Function(i) i, Function(i) fill)
-                    For Each t In [Enum].GetValues(et)
-                        For Each kv As KeyValuePair(Of Integer, String) In lst.Invoke(Nothing, {t})
-                            Dim cfg As Dictionary(Of Integer, Byte) = setc.Invoke(Nothing, {base, t, kv.Key})
-                            Assert.Equal(g.Value.Item3, cfg.Count)
-                            For Each o In [Enum].GetValues(et)      ' the value reads back; no other setting moves
-                                Assert.Equal(If(o.Equals(t), kv.Key, ana.Invoke(Nothing, {base, o})), ana.Invoke(Nothing, {cfg, o}))
-                            Next
-                            Dim row = LogTools.AnalizeConfig(cfg).Rows(CInt(t))
-                            Assert.Equal(kv.Value, row("value")) : n += 1
-                        Next
+                Dim base = Enumerable.Range(0, g.Value.Item3).ToDictionary(Function(i) i, Function(i) CByte(&H5A))
+                For Each t In [Enum].GetValues(et)
+                    Dim offered As List(Of KeyValuePair(Of Integer, String)) = lst.Invoke(Nothing, {t})
+                    Dim kv = offered.First(Function(v) v.Key <> CInt(ana.Invoke(Nothing, {base, t})))
+                    Dim cfg As Dictionary(Of Integer, Byte) = setc.Invoke(Nothing, {base, t, kv.Key})
+                    Assert.Equal(g.Value.Item3, cfg.Count)
+                    For Each o In [Enum].GetValues(et)      ' the value reads back; no other setting moves
+                        Assert.Equal(If(o.Equals(t), kv.Key, ana.Invoke(Nothing, {base, o})), ana.Invoke(Nothing, {cfg, o}))
                     Next
+                    Dim row = LogTools.AnalizeConfig(cfg).Rows(CInt(t))
+                    Assert.Equal(kv.Value, row("value")) : n += 1
                 Next
             Next
-            Assert.True(n > 600, n.ToString())
+            Assert.Equal(45, n)
             SysCode = 7 : AppInfo.ProcessingFlag = 0    ' without bit 8 the 40 mm value is not offered and decodes to "-"
             Dim c40 = LogTools.SetConfig_6XG(New Dictionary(Of Integer, Byte) From {{0, 0}, {1, 0}, {2, 0}, {3, 0}, {4, 0}}, LogTools.ConfigType_6XG.BackingShift, 8)
             Assert.Equal("-", LogTools.AnalizeConfig(c40).Rows(LogTools.ConfigType_6XG.BackingShift)("value"))

@@ -1,5 +1,3 @@
-Imports System.Threading
-
 ''' <summary>
 ''' A socat pseudo-terminal pair with the unit stand-in (stubs/UnitStandIn) on one end, started as
 ''' start.sh starts them; the program's end is stored as the port (AppInfo.PortNumber, so also in
