@@ -186,13 +186,13 @@ Public Class FormLog
             If IsNothing(Results) Then
                 Results = New FailRecords
             End If
-            ' Only channel records are cleared. Results.SelectedNode is not reset here, unlike the
-            ' other read buttons.
+            ' Only channel records are cleared.
             Results.ClearCHRecords()
             LogDialog.ExecProcess = CollectControl.Process.Log
             LogDialog.ExecCH = -1
             LogDialog.Results = Results
             If LogDialog.ShowDialog() = DialogResult.OK Then
+                Results.SelectedNode = -1
                 SelectedNode = -1
                 DisplayList()
             End If

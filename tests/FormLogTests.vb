@@ -133,6 +133,12 @@ Public Class FormLogTests
                  Assert.Equal({"120:00|-|ACT-B5"}, Rows(f.ViewPORT))
                  Assert.Empty(Rows(f.ViewSTBD))
                  Assert.Equal({"SelectAll", "ACT-B4", "ACT-B5", "ACT-B6"}, f.ComboListSA.Items.Cast(Of KeyValuePair(Of Integer, String))().Select(Function(p) p.Value))
+             End Sub,
+             Sub(f) f.ButtonCH.PerformClick(),
+             Sub(f)
+                 ' A new read shows every record again, as the combo's SelectAll says.
+                 Assert.Equal("SelectAll", f.ComboListSA.Text)
+                 Assert.Equal({"1:00|020-8|ACT-B6"}, Rows(f.ViewSTBD))
              End Sub)
     End Sub
 
