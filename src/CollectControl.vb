@@ -247,6 +247,8 @@ Public Class CollectControl
         Me.NodeCount = 0
         Me._ExecIndex = 0
         Me._ExecIndexCU = 0
+        Me._ExecNodesCH.Clear()
+        Me._ExecNodesCU.Clear()
         If Me.ExecProcess = Process.LogAll Then
             'Set LogAll nodes.
             For Each p In ModuleCommon.AppInfo.NodeTypes
@@ -594,8 +596,9 @@ Public Class CollectControl
                                     ' step for the current node from data byte 1. Example: 100
                                     ' / 4 nodes = 25 per node, and with data byte 1 = 5 the
                                     ' step is 5. A later keep-alive with data byte 0 = 3 then
-                                    ' reports ProgressNo + 15.
-                                    Me.SeqRate = CType((Me.ProgressTotal / Me.NodeCount), Single) / Me.RecvBuff(DATA_OFFSET + 1)
+                                    ' reports ProgressNo + 15. A Returned run reads one node
+                                    ' and leaves NodeCount at 0, which counts as 1 here.
+                                    Me.SeqRate = CType((Me.ProgressTotal / Math.Max(Me.NodeCount, 1)), Single) / Me.RecvBuff(DATA_OFFSET + 1)
                                 End If
                                 Me.OnProgress(New ProgressEventArgs(Me.ProgressNo + (Me.RecvBuff(DATA_OFFSET) * Me.SeqRate), Me.ProgressTotal))
                                 ' A keep-alive extends the wait by another 3000 ms without
@@ -1098,11 +1101,13 @@ Public Class CollectControl
         Next
         ModuleCommon.LogEntry(Level.DBG, "SendData:" & Test, "")
         Try
-            ' On a write error the timeout stays 0, which ends the watch loop.
+            ' On a write error the timeout stays 0, which ends the watch loop, and Failed is
+            ' raised.
             Me.Comm.Write(numSend, 0, numLength)
             Timeout = 3000
         Catch ex As Exception
             ModuleCommon.LogEntry(Level.ERR, ex.Message, "CollectControl.SendCommand")
+            Me.OnFailed(New FailedEventArgs(ErrorCodes.Failure))
         End Try
         Return Timeout
     End Function

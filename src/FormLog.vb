@@ -413,6 +413,8 @@ Public Class FormLog
                         DisplayList()
                     Catch ex As Exception
                         LogEntry(Level.ERR, ex.Message, "FormLog.ButtonSave_Click")
+                        ' A file that does not load leaves no results, so the button loads again.
+                        Results = Nothing
                     End Try
                 End If
             End If

@@ -498,7 +498,7 @@ Public Class FormSetting
     '	備考	:
     ' *********************************************************************************
     Private Sub ButtonClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonClose.Click
-        If ExecFlag = False Then
+        If ExecFlag = True Then
             '通信中止
             Call DevInf.ExecStop()
             ExecFlag = False
@@ -749,6 +749,8 @@ Public Class FormSetting
 
         '処理実行中以外
         ExecFlag = False
+        ' The progress dialog is closed below, so the timer must not complete it later.
+        TimerWait.Enabled = False
 
         ' FormExec is Nothing until the first write-type operation, and by now it may already be
         ' closed.
@@ -762,8 +764,9 @@ Public Class FormSetting
         End If
 
         ' The buttons come back without a new read, so the table still holds the values from
-        ' before the failed operation.
-        Call ButtonEnable(True)
+        ' before the failed operation. If the first read failed there are no values, and they
+        ' stay off.
+        Call ButtonEnable(IsNothing(Me.Results) = False)
 
     End Sub
 

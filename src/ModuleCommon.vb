@@ -90,9 +90,10 @@ Public Module ModuleCommon
 
         ' ログファイル数を確認
         Dim FileArray As String() = Directory.GetFiles(strFolder, "operation.*")
-        ' Sorted then reversed so the highest suffix is renamed first, e.g. .2 to .3 before .1 to
-        ' .2, which keeps each move target free.
-        Array.Sort(FileArray)
+        ' Sorted by length, then text, and reversed so the highest suffix is renamed first, e.g.
+        ' .10 to .11 before .9 to .10 and .2 to .3 before .1 to .2, which keeps each move target
+        ' free.
+        Array.Sort(FileArray, Function(a, b) If(a.Length = b.Length, String.CompareOrdinal(a, b), a.Length - b.Length))
         Array.Reverse(FileArray)
 
         ' operation.log、operation.log.1～3の存在確認

@@ -121,10 +121,10 @@ Public Class Utilities
     Public Shared Function CheckAsciiString(ByData As String) As Boolean
         Dim ans As Boolean = True
         Dim data() As Byte = Encoding.GetEncoding("shift_jis").GetBytes(ByData)
-        ' A double-byte character makes the byte count exceed the character count. Single-byte
-        ' Shift-JIS characters such as half-width katakana still pass, and an empty string returns
-        ' True.
-        If Not (ByData.Length = data.Length) Then
+        ' A double-byte character makes the byte count exceed the character count, and a
+        ' single-byte Shift-JIS character above 0x7F, such as half-width katakana, is no ASCII
+        ' either. An empty string returns True.
+        If Not (ByData.Length = data.Length) OrElse data.Any(Function(b) b > &H7F) Then
             ans = False
         End If
         Return ans
@@ -151,10 +151,8 @@ Public Class Utilities
                     ans = False
                     Exit Function
                 End If
-                ' Parts above 32767 make Convert.ToInt16 throw OverflowException instead of
-                ' returning False. Values from 256 to 32767 fail the range check.
-                IP(i) = Convert.ToInt16(Ips(i), 10)
-                If IP(i) < 0 Or IP(i) > 255 Then
+                ' A part too large for an Integer fails like any part above 255.
+                If Integer.TryParse(Ips(i), IP(i)) = False OrElse IP(i) < 0 Or IP(i) > 255 Then
                     ans = False
                     Exit Function
                 End If
@@ -472,7 +470,8 @@ Public Class Utilities
             Dim FileName As String
             For Each FileName In (Directory.GetFiles(FolderName))
                 'ファイル名先頭の日付が指定日より前なら削除する
-                If (CheckTime.ToString("yyyyMMdd") > Path.GetFileName(FileName).Substring(0, 8)) Then
+                ' A name shorter than the date is skipped.
+                If Path.GetFileName(FileName).Length >= 8 AndAlso (CheckTime.ToString("yyyyMMdd") > Path.GetFileName(FileName).Substring(0, 8)) Then
                     File.Delete(FileName)
                 End If
             Next
@@ -596,11 +595,9 @@ Public Class Utilities
     Public Shared Function CsvSplit(CsvStr As String, CsvChar As String) As String()
         '戻り値 (文字列配列)
         Dim ans() As String
-        Const MAXREC As Integer = 255
-        ' This 256-element array is returned as is only for empty or Nothing input, because Len
-        ' gives 0; every element is then Nothing. Otherwise the first ReDim Preserve shrinks it,
-        ' so the result has one element per field.
-        Dim CheckCsv() As String = New String(MAXREC) {} '作業領域 0～MAXREC
+        ' Empty or Nothing input gives one empty field. Otherwise the result has one element per
+        ' field.
+        Dim CheckCsv() As String = {""} '作業領域
         Dim ListCnt As Integer = Len(CsvStr)
         Dim ListPosCnt As Integer = 0
         Dim i As Integer
@@ -651,9 +648,9 @@ Public Class Utilities
         Dim ans() As Integer
         Dim ItemCnt As Integer = 0
         ' Returns the zero-based indexes of fields that start with a quote, using CsvSplit's
-        ' splitting rules. Example: 1,"a",2,"b" gives {1, 3}. With no quoted field the array still
-        ' holds one element, 0, the same as when only field 0 is quoted.
-        ReDim ans(ItemCnt)
+        ' splitting rules. Example: 1,"a",2,"b" gives {1, 3}. With no quoted field the array is
+        ' empty.
+        ans = New Integer() {}
         Dim ListCnt As Integer = Len(CsvStr)
         Dim columnCnt As Integer = 0
         Dim i As Integer

@@ -47,27 +47,12 @@ Public Class CollectControlTests
             port.Open()
             Dim session = Tasks.Task.Run(Function() Run(New FailRecords, process))
             For Each a In answers
-                Request(port)
+                UnitLine.Request(port)
                 port.Write(a, 0, a.Length)
             Next
             Return CType(session.Result, CollectControl.FailedEventArgs).Code
         End Using
     End Function
-
-    ''' <summary>Reads one request frame: command, length low/high, data, checksum.</summary>
-    Private Shared Function Request(port As IO.Ports.SerialPort) As Byte()
-        Dim f As New List(Of Byte)
-        For i As Integer = 0 To 2 : f.Add(CByte(port.ReadByte())) : Next
-        For i As Integer = 0 To f(1) : f.Add(CByte(port.ReadByte())) : Next
-        Return f.ToArray()
-    End Function
-
-    ''' <summary>Writes one answer frame with its checksum.</summary>
-    Private Shared Sub Answer(port As IO.Ports.SerialPort, cmd As Byte, ParamArray data As Byte())
-        Dim f = {cmd, CByte(data.Length), CByte(0)}.Concat(data).ToList()
-        f.Add(CByte(f.Skip(1).Sum(Function(b) CInt(b)) And &HFF))
-        port.Write(f.ToArray(), 0, f.Count)
-    End Sub
 
     ''' <summary>
     ''' The test is the unit for a whole LogAll: each node's request names that node and gets an
@@ -80,16 +65,57 @@ Public Class CollectControlTests
             port.Open()
             Dim session = Tasks.Task.Run(Function() Run(New FailRecords, CollectControl.Process.LogAll, -1, cc:=cc))
             For n As Integer = 0 To nodes.Length - 1
-                Request(port) : Answer(port, &HF0, 5)
-                Dim req = Request(port)
+                UnitLine.Request(port) : UnitLine.Answer(port, &HF0, 5)
+                Dim req = UnitLine.Request(port)
                 Assert.Equal(nodes(n), CInt(req(4)))
-                Answer(port, req(0) Or &HF0, 0, 0, 0, nodes(n), 0, If(n < nodes.Length - 1, 0, 1))
-                If n < nodes.Length - 1 Then Answer(port, req(0) Or &HF0, &HFF)
+                UnitLine.Answer(port, req(0) Or &HF0, 0, 0, 0, nodes(n), 0, If(n < nodes.Length - 1, 0, 1))
+                If n < nodes.Length - 1 Then UnitLine.Answer(port, req(0) Or &HF0, &HFF)
             Next
             Tasks.Task.Run(AddressOf cc.ExecStop)
-            Assert.Equal(New Byte() {&H32, 3, 0, 1, 4, 0, 8}, Request(port))
-            Answer(port, &HF2, &HFF)
+            Assert.Equal(New Byte() {&H32, 3, 0, 1, 4, 0, 8}, UnitLine.Request(port))
+            UnitLine.Answer(port, &HF2, &HFF)
             Assert.Equal(CollectControl.Process.Cancel, CType(session.Result, CollectControl.CompletedEventArgs).Code)
+        End Using
+    End Sub
+
+    ''' <summary>A second LogAll on the same control asks each node once, as the first did.</summary>
+    <Fact>
+    Public Sub SecondLogAllReadsEachNodeOnce()
+        Using unit As New UnitLine("-system 5", Act(5, 0, &HB4, 60, 0, 0), Rc(1, &HC1, 60, 0))
+            Dim cc As New CollectControl
+            For i As Integer = 1 To 2
+                Dim recs As New FailRecords
+                Assert.IsType(Of CollectControl.CompletedEventArgs)(Run(recs, CollectControl.Process.LogAll, -1, cc:=cc))
+                Assert.Equal(2, recs.TotalCount(True))
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>The line is lost after the system check: the retry cannot be written and the session fails.</summary>
+    <Fact>
+    Public Sub LostLineFails()
+        Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
+            port.Open()
+            Dim session = Tasks.Task.Run(Function() Run(New FailRecords, CollectControl.Process.LogAll, -1))
+            UnitLine.Request(port)
+            Line.Dispose() : Line = New UnitLine(Nothing)
+            Assert.Equal(CollectControl.ErrorCodes.Failure, CType(session.Result, CollectControl.FailedEventArgs).Code)
+        End Using
+    End Sub
+
+    ''' <summary>Keep-alives during a Returned run, which reads one node, move the progress on.</summary>
+    <Fact>
+    Public Sub KeepAliveInAReturnedRunReportsProgress()
+        Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
+            port.Open()
+            Dim cc As New CollectControl, progress As New List(Of Integer)
+            AddHandler cc.Progress, Sub(s, e) progress.Add(e.Progress)
+            Dim session = Tasks.Task.Run(Function() Run(New FailRecords, CollectControl.Process.Returned, 3, cc:=cc))
+            UnitLine.Request(port) : UnitLine.Answer(port, &HF0, 5)
+            UnitLine.Request(port) : UnitLine.Answer(port, &HFE, 0, 4) : UnitLine.Answer(port, &HFE, 2, 4)
+            UnitLine.Answer(port, &HF2, 0, 0, 0, 3, 0, 0) : UnitLine.Answer(port, &HF2, &HFF)
+            Assert.IsType(Of CollectControl.CompletedEventArgs)(session.Result)
+            Assert.Equal({0, 50}, progress)
         End Using
     End Sub
 

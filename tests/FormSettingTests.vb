@@ -223,6 +223,62 @@ Public Class FormSettingTests
         Assert.Equal("SN-0001", State("Serial"))
     End Sub
 
+    ''' <summary>
+    ''' The test is the unit: the first read fails (a wrong checksum), its message is closed, and
+    ''' with nothing read the buttons stay off.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedFirstReadLeavesTheButtonsOff()
+        AppInfo.LoadSettings()
+        Line = New UnitLine(Nothing)
+        Dim buttons As Boolean() = Nothing
+        Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
+            port.Open()
+            Dim unit = Tasks.Task.Run(Sub()
+                                          UnitLine.Request(port)
+                                          port.Write({&HF0, 1, 0, 5, 7}, 0, 5)
+                                      End Sub)
+            Answering(Sub()
+                          Using f As New FormSetting
+                              f.ShowDialog()
+                          End Using
+                      End Sub, Answer(Of Form)(Sub(b) b.Close(), Function(b) b.GetType().Name = "MessageBoxForm"),
+                      Answer(Of FormSetting)(Sub(f)
+                                                 buttons = {f.ButtonInit.Enabled, f.ButtonSystemSelect.Enabled, f.ButtonSerial.Enabled}
+                                                 f.Close()
+                                             End Sub))
+            unit.Wait()
+        End Using
+        Assert.Equal({False, False, False}, buttons)
+    End Sub
+
+    ''' <summary>
+    ''' The test is the unit and answers the system check but not the read: CLOSE stops the read,
+    ''' so the stop goes out at once and not the retry's system check 3 s later.
+    ''' </summary>
+    <Fact>
+    Public Sub CloseDuringTheReadStopsIt()
+        AppInfo.LoadSettings()
+        Line = New UnitLine(Nothing)
+        Dim codes As New List(Of Byte)
+        Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
+            port.Open()
+            Dim unit = Tasks.Task.Run(Sub()
+                                          UnitLine.Request(port) : UnitLine.Answer(port, &HF0, 5)
+                                          codes.Add(UnitLine.Request(port)(0))
+                                          codes.Add(UnitLine.Request(port)(0))
+                                          If codes(1) = &H34 Then UnitLine.Answer(port, &HF4, 2, 2, 0, 0, 0, 2, 0, 0, 0)
+                                      End Sub)
+            Answering(Sub()
+                          Using f As New FormSetting
+                              f.ShowDialog()
+                          End Using
+                      End Sub, Answer(Of FormSetting)(Sub(f) f.ButtonClose.PerformClick(), Function(f) codes.Count = 1))
+            unit.Wait()
+        End Using
+        Assert.Equal(New Byte() {&H34, &H34}, codes)
+    End Sub
+
     <Fact>
     Public Sub LanguageChangeReopensTheScreen()
         Unit(5)

@@ -22,6 +22,12 @@ Public Class SettingsTests
         ' Count=3: operation.log.3 goes, the others move up by one.
         LogInitialize()
         Assert.Equal({".1=", ".2=.1", ".3=.2"}, Directory.GetFiles(folder).Select(Function(f) Path.GetExtension(f) & "=" & File.ReadAllText(f)).OrderBy(Function(s) s))
+        ' Count=11 with .1 to .10: .10 moves to .11 before .9 takes its place.
+        For Each f In Directory.GetFiles(folder) : File.Delete(f) : Next
+        For n As Integer = 1 To 10 : File.WriteAllText(Path.Combine(folder, "operation.log." & n), n.ToString()) : Next
+        AppInfo.LogCount = 11
+        LogInitialize()
+        Assert.Equal(Enumerable.Range(2, 10).Select(Function(n) $".{n}={n - 1}"), Directory.GetFiles(folder).Select(Function(f) Path.GetExtension(f) & "=" & File.ReadAllText(f)).OrderBy(Function(s) s.Length).ThenBy(Function(s) s))
         ' Count=0 deletes every log.
         AppInfo.LogCount = 0
         LogInitialize()

@@ -32,6 +32,21 @@ Friend Class UnitLine
         End Get
     End Property
 
+    ''' <summary>Reads one request frame from the unit's end: command, length low/high, data, checksum.</summary>
+    Shared Function Request(port As IO.Ports.SerialPort) As Byte()
+        Dim f As New List(Of Byte)
+        For i As Integer = 0 To 2 : f.Add(CByte(port.ReadByte())) : Next
+        For i As Integer = 0 To f(1) : f.Add(CByte(port.ReadByte())) : Next
+        Return f.ToArray()
+    End Function
+
+    ''' <summary>Writes one answer frame with its checksum from the unit's end.</summary>
+    Shared Sub Answer(port As IO.Ports.SerialPort, cmd As Byte, ParamArray data As Byte())
+        Dim f = {cmd, CByte(data.Length), CByte(0)}.Concat(data).ToList()
+        f.Add(CByte(f.Skip(1).Sum(Function(b) CInt(b)) And &HFF))
+        port.Write(f.ToArray(), 0, f.Count)
+    End Sub
+
     Private Sub Start(file As String, args As String, ready As String)
         Procs.Add(Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False}))
         For i As Integer = 1 To 300
