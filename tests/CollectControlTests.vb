@@ -1,6 +1,6 @@
 ''' <summary>
-''' CollectControl's error paths and its stop, run as DialogProgress runs them, with the test as the
-''' unit (or no unit) on a socat pair that each test starts and stops.
+''' CollectControl's sessions, error paths and stop, run as DialogProgress runs them, with the test
+''' as the unit (or the stand-in, or no unit) on a socat pair that each test starts and stops.
 ''' </summary>
 Public Class CollectControlTests
     Implements IDisposable

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The settings screen's jobs as the program runs them: FormMenu's DIP-SW button, DialogPassword,
 ''' then FormSetting against the unit stand-in of system 5 to 8 (or 0, not set); a timer plays the
-''' steps, pressing buttons and answering the modal dialogs.
+''' steps, pressing buttons and answering the modal dialogs. Its failure paths open FormSetting
+''' alone, with the test as the unit.
 ''' </summary>
 Public Class FormSettingTests
     Implements IDisposable
