@@ -224,59 +224,53 @@ Public Class FormSettingTests
         Assert.Equal("SN-0001", State("Serial"))
     End Sub
 
-    ''' <summary>
-    ''' The test is the unit: the first read fails (a wrong checksum), its message is closed, and
-    ''' with nothing read the buttons stay off.
-    ''' </summary>
-    <Fact>
-    Public Sub FailedFirstReadLeavesTheButtonsOff()
+    ''' <summary>Opens FormSetting alone with the test as the unit: unit runs on the unit's end of the line while the steps answer the screen.</summary>
+    Private Sub Alone(unit As Action(Of IO.Ports.SerialPort), ParamArray steps As Func(Of Form, Action)())
         AppInfo.LoadSettings()
         Line = New UnitLine(Nothing)
-        Dim buttons As Boolean() = Nothing
         Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
             port.Open()
-            Dim unit = Tasks.Task.Run(Sub()
-                                          UnitLine.Request(port)
-                                          port.Write({&HF0, 1, 0, 5, 7}, 0, 5)
-                                      End Sub)
+            Dim answers = Tasks.Task.Run(Sub() unit(port))
             Answering(Sub()
                           Using f As New FormSetting
                               f.ShowDialog()
                           End Using
-                      End Sub, Answer(Of Form)(Sub(b) b.Close(), Function(b) b.GetType().Name = "MessageBoxForm"),
-                      Answer(Of FormSetting)(Sub(f)
-                                                 buttons = {f.ButtonInit.Enabled, f.ButtonSystemSelect.Enabled, f.ButtonSerial.Enabled}
-                                                 f.Close()
-                                             End Sub))
-            unit.Wait()
+                      End Sub, steps)
+            answers.Wait()
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The first read fails (a wrong checksum), its message is closed, and with nothing read the
+    ''' buttons stay off.
+    ''' </summary>
+    <Fact>
+    Public Sub FailedFirstReadLeavesTheButtonsOff()
+        Dim buttons As Boolean() = Nothing
+        Alone(Sub(port)
+                  UnitLine.Request(port)
+                  port.Write({&HF0, 1, 0, 5, 7}, 0, 5)
+              End Sub, Answer(Of Form)(Sub(b) b.Close(), Function(b) b.GetType().Name = "MessageBoxForm"),
+              Answer(Of FormSetting)(Sub(f)
+                                         buttons = {f.ButtonInit.Enabled, f.ButtonSystemSelect.Enabled, f.ButtonSerial.Enabled}
+                                         f.Close()
+                                     End Sub))
         Assert.Equal({False, False, False}, buttons)
     End Sub
 
     ''' <summary>
-    ''' The test is the unit and answers the system check but not the read: CLOSE stops the read,
-    ''' so the stop goes out at once and not the retry's system check 3 s later.
+    ''' The unit answers the system check but not the read: CLOSE stops the read, so the stop goes
+    ''' out at once and not the retry's system check 3 s later.
     ''' </summary>
     <Fact>
     Public Sub CloseDuringTheReadStopsIt()
-        AppInfo.LoadSettings()
-        Line = New UnitLine(Nothing)
         Dim codes As New List(Of Byte)
-        Using port As New IO.Ports.SerialPort(Line.Dir & "/ttyUnit") With {.ReadTimeout = 5000}
-            port.Open()
-            Dim unit = Tasks.Task.Run(Sub()
-                                          UnitLine.Request(port) : UnitLine.Answer(port, &HF0, 5)
-                                          codes.Add(UnitLine.Request(port)(0))
-                                          codes.Add(UnitLine.Request(port)(0))
-                                          If codes(1) = &H34 Then UnitLine.Answer(port, &HF4, 2, 2, 0, 0, 0, 2, 0, 0, 0)
-                                      End Sub)
-            Answering(Sub()
-                          Using f As New FormSetting
-                              f.ShowDialog()
-                          End Using
-                      End Sub, Answer(Of FormSetting)(Sub(f) f.ButtonClose.PerformClick(), Function(f) codes.Count = 1))
-            unit.Wait()
-        End Using
+        Alone(Sub(port)
+                  UnitLine.Request(port) : UnitLine.Answer(port, &HF0, 5)
+                  codes.Add(UnitLine.Request(port)(0))
+                  codes.Add(UnitLine.Request(port)(0))
+                  If codes(1) = &H34 Then UnitLine.Answer(port, &HF4, 2, 2, 0, 0, 0, 2, 0, 0, 0)
+              End Sub, Answer(Of FormSetting)(Sub(f) f.ButtonClose.PerformClick(), Function(f) codes.Count = 1))
         Assert.Equal(New Byte() {&H34, &H34}, codes)
     End Sub
 
