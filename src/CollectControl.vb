@@ -551,15 +551,14 @@ Public Class CollectControl
                         End If
                         Dim hsum As Integer = 0
                         ' The checksum is the low byte of the sum of the two length bytes and
-                        ' the data, without the command byte. CommandLength is never negative,
-                        ' so the range always runs from 1 to 2 + CommandLength. Example: 01 00
-                        ' 05 sums to 6, so the checksum byte must be 06.
-                        For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                        ' the data, without the command byte. Example: 01 00 05 sums to 6, so
+                        ' the checksum byte must be 06.
+                        For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                             hsum += Me.RecvBuff(idx)
                         Next
                         ' Element 0 of GetBytes is the low byte on little-endian hardware.
                         ' This matches the And &HFF used when sending.
-                        If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                        If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                             ' The reported system code must be a key of AppInfo.Systems. A new
                             ' record adopts it and sets ModuleCommon.SysCode, which later
                             ' requests depend on. An existing record must match its stored
@@ -610,10 +609,10 @@ Public Class CollectControl
                             End If
                         End If
                         Dim hsum As Integer = 0
-                        For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                        For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                             hsum += Me.RecvBuff(idx)
                         Next
-                        If System.BitConverter.GetBytes(hsum).ElementAt(0) <> Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                        If System.BitConverter.GetBytes(hsum)(0) <> Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                             Me.OnFailed(New FailedEventArgs(ErrorCodes.Checksum)) : Return 0
                         End If
 
@@ -693,10 +692,10 @@ Public Class CollectControl
                     Case REQ_INI
                         If Me.RecvBuff(0) = RES_INI Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -711,10 +710,10 @@ Public Class CollectControl
                     Case REQ_CLR
                         If Me.RecvBuff(0) = RES_CLR Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Nothing)) : Return 0
                             Else
                                 '--- Checksum is different.
@@ -728,10 +727,10 @@ Public Class CollectControl
                     Case REQ_SET
                         If Me.RecvBuff(0) = RES_SET Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -746,10 +745,10 @@ Public Class CollectControl
                     Case REQ_INF
                         If Me.RecvBuff(0) = RES_INF Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -764,10 +763,10 @@ Public Class CollectControl
                     Case REQ_SER
                         If Me.RecvBuff(0) = RES_SER Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -782,10 +781,10 @@ Public Class CollectControl
                     Case REQ_SETVAR
                         If Me.RecvBuff(0) = RES_SETVAR Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -800,10 +799,10 @@ Public Class CollectControl
                     Case REQ_SETINF
                         If Me.RecvBuff(0) = RES_SETINF Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -818,10 +817,10 @@ Public Class CollectControl
                     Case REQ_USERINI
                         If Me.RecvBuff(0) = RES_USERINI Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -836,10 +835,10 @@ Public Class CollectControl
                     Case REQ_SYSSET
                         If Me.RecvBuff(0) = RES_SYSSET Then
                             Dim hsum As Integer = 0
-                            For idx As Integer = {1, 2 + Me.CommandLength}.Min To {1, 2 + Me.CommandLength}.Max
+                            For idx As Integer = 1 To LEN_SIZE + Me.CommandLength
                                 hsum += Me.RecvBuff(idx)
                             Next
-                            If System.BitConverter.GetBytes(hsum).ElementAt(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
+                            If System.BitConverter.GetBytes(hsum)(0) = Me.RecvBuff(DATA_OFFSET + Me.CommandLength) Then
                                 Me.Records.Add(Me.RecvBuff, DATA_OFFSET + Me.CommandLength + SUM_SIZE)
                                 Me.OnCompleted(New CompletedEventArgs(Me.ExecProcess, Me.Records)) : Return 0
                             Else
@@ -953,7 +952,7 @@ Public Class CollectControl
         Dim dataLength As Integer = 0
         Dim Timeout As Long = 0
         Dim hsum As Integer = 0
-        Dim Test As String = ""
+        Dim SendDump As String = ""
         ' A session, and each further node in a multi-node run, starts with the system check.
         ' Setting SystemFlag here makes the next call send the real request.
         If Me.SystemFlag = False Then
@@ -1097,9 +1096,9 @@ Public Class CollectControl
         '--- Write
         ModuleCommon.LogEntry(Level.DBG, Me.RequestCode.ToString("X2"), "CollectControl.SendCommand")
         For whIndex As Integer = 0 To CMND_SIZE + dataLength
-            Test &= numSend(whIndex).ToString("X2")
+            SendDump &= numSend(whIndex).ToString("X2")
         Next
-        ModuleCommon.LogEntry(Level.DBG, "SendData:" & Test, "")
+        ModuleCommon.LogEntry(Level.DBG, "SendData:" & SendDump, "")
         Try
             ' On a write error the timeout stays 0, which ends the watch loop, and Failed is
             ' raised.

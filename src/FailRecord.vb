@@ -317,8 +317,8 @@ Public Class FailRecord
             offsetUPTIME = OFFSET_CU_HISTORY_UPTIME
             offsetUSETIME = OFFSET_CU_HISTORY_USETIME
         Else
-            offsetUPTIME = OFFSET_CU_HISTORY_UPTIME
-            offsetUSETIME = OFFSET_CU_HISTORY_USETIME
+            offsetUPTIME = OFFSET_CU_HISTORY_UPTIME_67XG
+            offsetUSETIME = OFFSET_CU_HISTORY_USETIME_67XG
         End If
 
         ' The time is a 32-bit little-endian value, byte 0 lowest. For example, bytes 10 0E 00 00
@@ -393,7 +393,7 @@ Public Class FailRecord
         Dim d = vin / 5 * 100 / (1 - vin / 5)
         ' Passing e as the base makes this a natural log. The expression equals 1/x - 273, and
         ' 0.0033557… is 1/298, so d = 100 gives 298 - 273 = 25. This result is not clamped at 0.
-        Dim ret As Double = (1 - 273 * (Math.Log(d / 100, 2.71828182845904) / 4250 + 0.003355704697986577)) / (Math.Log(d / 100, 2.71828182845904) / 4250 + 0.003355704697986577)
+        Dim ret As Double = (1 - 273 * (Math.Log(d / 100, Math.E) / 4250 + 0.003355704697986577)) / (Math.Log(d / 100, Math.E) / 4250 + 0.003355704697986577)
         Return Math.Round(ret, 0, MidpointRounding.AwayFromZero).ToString()
     End Function
     Public Shared Function VcanAmpereString(High As Byte, Low As Byte) As String

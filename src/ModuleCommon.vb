@@ -44,18 +44,18 @@ Public Module ModuleCommon
     ''' </summary>
     Public Function CreateFolder(ByVal Name As String) As Boolean
         CreateFolder = True
-        Dim name3 As String = ""
+        Dim Folder As String = ""
         Dim Kaisou() As String
 
         If System.IO.Directory.Exists(Name) = False Then
             Kaisou = Name.Split("\"c)
 
-            name3 = ""
+            Folder = ""
             Try
                 For i As Integer = 0 To Kaisou.Length - 1
-                    name3 &= Kaisou(i) & "\"
-                    If Not System.IO.Directory.Exists(name3) Then
-                        System.IO.Directory.CreateDirectory(name3)
+                    Folder &= Kaisou(i) & "\"
+                    If Not System.IO.Directory.Exists(Folder) Then
+                        System.IO.Directory.CreateDirectory(Folder)
                     End If
 
                 Next

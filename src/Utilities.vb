@@ -601,12 +601,12 @@ Public Class Utilities
         Dim ListCnt As Integer = Len(CsvStr)
         Dim ListPosCnt As Integer = 0
         Dim i As Integer
-        Dim ze As Boolean = False
+        Dim InQuotes As Boolean = False
         Dim mozi As Integer
         For i = 1 To ListCnt
             ' Separators split only outside quotes, and only a one-character CsvChar can match.
             ' Example: x,"a,b",y gives x / a,b / y.
-            If ((Mid(CsvStr, i, 1) = CsvChar) And (ze = False)) Then
+            If ((Mid(CsvStr, i, 1) = CsvChar) And (InQuotes = False)) Then
                 ' A separator in the first position adds an empty leading field, so ",a" gives ""
                 ' and "a". A trailing separator likewise gives a trailing empty field.
                 If (i = 1) Then
@@ -628,10 +628,10 @@ Public Class Utilities
                 ' A quote opens quoted mode only as the first character of a field, and any later
                 ' quote closes it. Quote characters are never copied into a field.
                 If ((mozi = 0) And (Mid(CsvStr, i, 1) = """")) Then
-                    ze = True
+                    InQuotes = True
                 Else
                     If (Mid(CsvStr, i, 1) = """") Then
-                        ze = False
+                        InQuotes = False
                     Else
                         CheckCsv(ListPosCnt - 1) += Mid(CsvStr, i, 1)
                     End If
@@ -654,10 +654,10 @@ Public Class Utilities
         Dim ListCnt As Integer = Len(CsvStr)
         Dim columnCnt As Integer = 0
         Dim i As Integer
-        Dim ze As Boolean = False
+        Dim InQuotes As Boolean = False
         Dim mozi As Integer
         For i = 1 To ListCnt
-            If ((Mid(CsvStr, i, 1) = CsvChar) And (ze = False)) Then
+            If ((Mid(CsvStr, i, 1) = CsvChar) And (InQuotes = False)) Then
                 If (i = 1) Then
                     columnCnt = columnCnt + 1
                 End If
@@ -669,12 +669,12 @@ Public Class Utilities
                     mozi = 0
                 End If
                 If ((mozi = 0) And (Mid(CsvStr, i, 1) = """")) Then
-                    ze = True
+                    InQuotes = True
                     ReDim Preserve ans(ItemCnt)
                     ans(ItemCnt) = columnCnt - 1
                     ItemCnt = ItemCnt + 1
                 ElseIf (Mid(CsvStr, i, 1) = """") Then
-                    ze = False
+                    InQuotes = False
                 End If
                 mozi = mozi + 1
             End If
