@@ -223,16 +223,16 @@ Public Class FailRecordACT
             ' Row i shows bit i-1 of each switch byte, so only the low four bits appear. Example:
             ' _DipSW(3) = &H5 sets sw3 in rows 1 and 3.
             For i As Integer = 1 To 4
-                Dim idx As Integer = 1
-                idx <<= (i - 1)
+                Dim mask As Integer = 1
+                mask <<= (i - 1)
 
                 dr = dt.NewRow
                 dr("no") = i.ToString
-                dr("sw1") = ((_DipSW(1) And idx) = idx)
-                dr("sw2") = ((_DipSW(2) And idx) = idx)
-                dr("sw3") = ((_DipSW(3) And idx) = idx)
-                dr("sw4") = ((_DipSW(4) And idx) = idx)
-                dr("sw5") = ((_DipSW(5) And idx) = idx)
+                dr("sw1") = ((_DipSW(1) And mask) = mask)
+                dr("sw2") = ((_DipSW(2) And mask) = mask)
+                dr("sw3") = ((_DipSW(3) And mask) = mask)
+                dr("sw4") = ((_DipSW(4) And mask) = mask)
+                dr("sw5") = ((_DipSW(5) And mask) = mask)
 
                 dt.Rows.Add(dr)
             Next
@@ -247,8 +247,7 @@ Public Class FailRecordACT
             ' Before initialisation this returns a table with no columns.
             If Not InitialFlag Then Return New DataTable
 
-            Dim dt As DataTable = LogTools.AnalizeConfig(_ConfigSetting)
-            Return dt
+            Return LogTools.AnalizeConfig(_ConfigSetting)
         End Get
     End Property
 
@@ -335,38 +334,38 @@ Public Class FailRecordACT
         If ModuleCommon.SysCode = 6 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
             dr("header") = My.Resources.LogMessages.T_CU_ShiftOutCan
-            Dim ThrottleType As String = "-"
+            Dim ShiftType As String = "-"
             ' Only 0, 100 and 156 are named, and any other value shows "-". The Select runs even
             ' when the block is absent, but the flag then replaces the result.
             Select Case CurrentData(27) '非公開項目
                 Case 0
-                    ThrottleType = "N"
+                    ShiftType = "N"
                 Case 100
-                    ThrottleType = "F"
+                    ShiftType = "F"
                 Case 156
-                    ThrottleType = "R"
+                    ShiftType = "R"
             End Select
-            dr("current") = If(CurrentFlag, ThrottleType, "-")
-            ThrottleType = "-"
+            dr("current") = If(CurrentFlag, ShiftType, "-")
+            ShiftType = "-"
             Select Case PrevHarfData(27) '非公開項目
                 Case 0
-                    ThrottleType = "N"
+                    ShiftType = "N"
                 Case 100
-                    ThrottleType = "F"
+                    ShiftType = "F"
                 Case 156
-                    ThrottleType = "R"
+                    ShiftType = "R"
             End Select
-            dr("harf") = If(PreHarfFlag, ThrottleType, "-")
-            ThrottleType = "-"
+            dr("harf") = If(PreHarfFlag, ShiftType, "-")
+            ShiftType = "-"
             Select Case PrevOneData(27) '非公開項目
                 Case 0
-                    ThrottleType = "N"
+                    ShiftType = "N"
                 Case 100
-                    ThrottleType = "F"
+                    ShiftType = "F"
                 Case 156
-                    ThrottleType = "R"
+                    ShiftType = "R"
             End Select
-            dr("one") = If(PreOneFlag, ThrottleType, "-")
+            dr("one") = If(PreOneFlag, ShiftType, "-")
             dt.Rows.Add(dr)
         End If
 
@@ -961,9 +960,9 @@ Public Class FailRecordACT
             Me.Serial = Me.Serial & "-" & "XXX"
         Else
             Dim iSerialNumber As Long = RecData(32)
-            iSerialNumber = CLng((iSerialNumber << 8) + RecData(31))
-            iSerialNumber = CLng((iSerialNumber << 8) + RecData(30))
-            iSerialNumber = CLng((iSerialNumber << 8) + RecData(29))
+            iSerialNumber = (iSerialNumber << 8) + RecData(31)
+            iSerialNumber = (iSerialNumber << 8) + RecData(30)
+            iSerialNumber = (iSerialNumber << 8) + RecData(29)
             Me.Serial = Me.Serial & "-" & iSerialNumber.ToString("000")
         End If
 
@@ -971,13 +970,13 @@ Public Class FailRecordACT
         ' starts at block byte 29 and its control node SA is byte 28. ERoffset points at the block
         ' start, so bytes 0 and 1 give the unit status fields.
         If CurrentFlag Then
-            CurrentErrors = Errors(REC_OFFSET + DataSize * 0 + 29, CurrentData(28), REC_OFFSET + DataSize * 0)
+            CurrentErrors = Errors(REC_OFFSET + DataSize * 0 + OFFSET_CU_HISTORY_ACTERRDETAIL, CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA), REC_OFFSET + DataSize * 0)
         End If
         If PreHarfFlag Then
-            PreHarfErrors = Errors(REC_OFFSET + DataSize * 1 + 29, PrevHarfData(28), REC_OFFSET + DataSize * 1)
+            PreHarfErrors = Errors(REC_OFFSET + DataSize * 1 + OFFSET_CU_HISTORY_ACTERRDETAIL, PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA), REC_OFFSET + DataSize * 1)
         End If
         If PreOneFlag Then
-            PreOneErrors = Errors(REC_OFFSET + DataSize * 2 + 29, PrevOneData(28), REC_OFFSET + DataSize * 2)
+            PreOneErrors = Errors(REC_OFFSET + DataSize * 2 + OFFSET_CU_HISTORY_ACTERRDETAIL, PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA), REC_OFFSET + DataSize * 2)
         End If
     End Sub
 
@@ -1075,9 +1074,7 @@ Public Class FailRecordACT
             strArr(0) = RecData(35)
             strArr(1) = RecData(36)
             strArr(2) = RecData(37)
-            ' CU_ERRDETAIL_POINT is 38, so this reads the fourth prefix byte in the sequence
-            ' 35-39.
-            strArr(3) = RecData(CU_ERRDETAIL_POINT)
+            strArr(3) = RecData(38)
             strArr(4) = RecData(39)
             Me.Serial = enc.GetString(strArr)
         Else
@@ -1088,9 +1085,9 @@ Public Class FailRecordACT
             Me.Serial = Me.Serial & "-" & "XXX"
         Else
             Dim iSerialNumber As Long = RecData(34)
-            iSerialNumber = CLng((iSerialNumber << 8) + RecData(33))
-            iSerialNumber = CLng((iSerialNumber << 8) + RecData(32))
-            iSerialNumber = CLng((iSerialNumber << 8) + RecData(31))
+            iSerialNumber = (iSerialNumber << 8) + RecData(33)
+            iSerialNumber = (iSerialNumber << 8) + RecData(32)
+            iSerialNumber = (iSerialNumber << 8) + RecData(31)
             Me.Serial = Me.Serial & "-" & iSerialNumber.ToString("000")
         End If
 
@@ -1099,33 +1096,33 @@ Public Class FailRecordACT
         ' control node SA at byte 33.
         If RecData(14) = 7 Then
             If CurrentFlag Then
-                CurrentErrors = Errors_6XG(REC_OFFSET + DataSize * 0 + 34, CurrentData(33), REC_OFFSET + DataSize * 0)
+                CurrentErrors = Errors_6XG(REC_OFFSET + DataSize * 0 + OFFSET_CU_HISTORY_ACTERRDETAIL_6XG, CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG), REC_OFFSET + DataSize * 0)
             End If
             If PreHarfFlag Then
-                PreHarfErrors = Errors_6XG(REC_OFFSET + DataSize * 1 + 34, PrevHarfData(33), REC_OFFSET + DataSize * 1)
+                PreHarfErrors = Errors_6XG(REC_OFFSET + DataSize * 1 + OFFSET_CU_HISTORY_ACTERRDETAIL_6XG, PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG), REC_OFFSET + DataSize * 1)
             End If
             If PreOneFlag Then
-                PreOneErrors = Errors_6XG(REC_OFFSET + DataSize * 2 + 34, PrevOneData(33), REC_OFFSET + DataSize * 2)
+                PreOneErrors = Errors_6XG(REC_OFFSET + DataSize * 2 + OFFSET_CU_HISTORY_ACTERRDETAIL_6XG, PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG), REC_OFFSET + DataSize * 2)
             End If
         ElseIf RecData(14) = 8 Then
             If CurrentFlag Then
-                CurrentErrors = Errors_7XG(REC_OFFSET + DataSize * 0 + 34, CurrentData(33), REC_OFFSET + DataSize * 0)
+                CurrentErrors = Errors_7XG(REC_OFFSET + DataSize * 0 + OFFSET_CU_HISTORY_ACTERRDETAIL_7XG, CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_7XG), REC_OFFSET + DataSize * 0)
             End If
             If PreHarfFlag Then
-                PreHarfErrors = Errors_7XG(REC_OFFSET + DataSize * 1 + 34, PrevHarfData(33), REC_OFFSET + DataSize * 1)
+                PreHarfErrors = Errors_7XG(REC_OFFSET + DataSize * 1 + OFFSET_CU_HISTORY_ACTERRDETAIL_7XG, PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA_7XG), REC_OFFSET + DataSize * 1)
             End If
             If PreOneFlag Then
-                PreOneErrors = Errors_7XG(REC_OFFSET + DataSize * 2 + 34, PrevOneData(33), REC_OFFSET + DataSize * 2)
+                PreOneErrors = Errors_7XG(REC_OFFSET + DataSize * 2 + OFFSET_CU_HISTORY_ACTERRDETAIL_7XG, PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA_7XG), REC_OFFSET + DataSize * 2)
             End If
         Else
             If CurrentFlag Then
-                CurrentErrors = Errors_NoModel(REC_OFFSET + DataSize * 0 + 34, CurrentData(33), REC_OFFSET + DataSize * 0)
+                CurrentErrors = Errors_NoModel(REC_OFFSET + DataSize * 0 + OFFSET_CU_HISTORY_ACTERRDETAIL_NONE, CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_NONE), REC_OFFSET + DataSize * 0)
             End If
             If PreHarfFlag Then
-                PreHarfErrors = Errors_NoModel(REC_OFFSET + DataSize * 1 + 34, PrevHarfData(33), REC_OFFSET + DataSize * 1)
+                PreHarfErrors = Errors_NoModel(REC_OFFSET + DataSize * 1 + OFFSET_CU_HISTORY_ACTERRDETAIL_NONE, PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA_NONE), REC_OFFSET + DataSize * 1)
             End If
             If PreOneFlag Then
-                PreOneErrors = Errors_NoModel(REC_OFFSET + DataSize * 2 + 34, PrevOneData(33), REC_OFFSET + DataSize * 2)
+                PreOneErrors = Errors_NoModel(REC_OFFSET + DataSize * 2 + OFFSET_CU_HISTORY_ACTERRDETAIL_NONE, PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA_NONE), REC_OFFSET + DataSize * 2)
             End If
         End If
     End Sub
@@ -1417,10 +1414,10 @@ Public Class FailRecordACT
         ' groups from Idx+7, then four 2-byte RC groups.
         If Node = ModuleCommon.ConnectNode Then
             Idx += 7
-            For loop1 As Integer = 1 To 3
+            For slot As Integer = 1 To 3
                 ' Turns slot 1-3 into the CU number used in the codes and in the absence check
                 ' below.
-                Dim ActCUNo As Integer = ChangeCUNo(ModuleCommon.ConnectNode, loop1)
+                Dim ActCUNo As Integer = ChangeCUNo(ModuleCommon.ConnectNode, slot)
                 Dim ActCUNoCon As Boolean = True
                 ' A CU whose 2-bit field in byte 1 of the block is 3 is skipped. CU5 uses bits
                 ' 0-1, CU8 bits 2-3, CU6 bits 4-5 and CU7 bits 6-7.
@@ -1443,33 +1440,33 @@ Public Class FailRecordACT
                         End If
                 End Select
                 If ActCUNoCon Then
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &HC0) = &H40 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 4) And &HC0) = &H40 Then
                         lstErr.Add($"040-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &HC0) = &H80 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 4) And &HC0) = &H80 Then
                         lstErr.Add($"041-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H40) = &H40 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 5) And &H40) = &H40 Then
                         lstErr.Add($"050-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 0) And &H70) = &H40 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 0) And &H70) = &H40 Then
                         lstErr.Add($"060-{ActCUNo}")
                     End If
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 0) And &H70) = &H20 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 0) And &H70) = &H20 Then
                         lstErr.Add($"070-{ActCUNo}")
                     End If
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 0) And &H70) = &H30 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 0) And &H70) = &H30 Then
                         lstErr.Add($"080-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 0) And &H70) = &H50 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 0) And &H70) = &H50 Then
                         lstErr.Add($"100-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H1) = &H1 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H1) = &H1 Then
                         If ActCUNo = 5 Or ActCUNo = 6 Then
                             lstErr.Add($"170-{ActCUNo}")
                         End If
@@ -1479,92 +1476,92 @@ Public Class FailRecordACT
                     End If
 
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H2) = &H2 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H2) = &H2 Then
                         lstErr.Add($"200-{ActCUNo}")
                     End If
 
                     If ModuleCommon.SysCode = 6 Or ModuleCommon.SysCode = 8 Or ModuleCommon.AppInfo.DebugFlag Then
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H80) = &H80 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H80) = &H80 Then
                             lstErr.Add($"270-{ActCUNo}")
                         End If
                     End If
 
                     If ModuleCommon.SysCode = 5 Or ModuleCommon.SysCode = 7 Or ModuleCommon.AppInfo.DebugFlag Then
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H7) = &H1 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H7) = &H1 Then
                             lstErr.Add($"250-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H7) = &H3 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H7) = &H3 Then
                             lstErr.Add($"250-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H7) = &H2 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H7) = &H2 Then
                             lstErr.Add($"260-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H7) = &H4 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H7) = &H4 Then
                             lstErr.Add($"260-{ActCUNo}")
                         End If
                     End If
 
                     'Transmission shift error
                     If ModuleCommon.SysCode = 5 Or ModuleCommon.SysCode = 8 Or ModuleCommon.AppInfo.DebugFlag Then
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H38) = &H8 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H38) = &H8 Then
                             lstErr.Add($"280-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H38) = &H18 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H38) = &H18 Then
                             lstErr.Add($"280-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H38) = &H10 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H38) = &H10 Then
                             lstErr.Add($"290-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H38) = &H20 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 2) And &H38) = &H20 Then
                             lstErr.Add($"290-{ActCUNo}")
                         End If
                     End If
 
                     If ModuleCommon.SysCode = 5 Or ModuleCommon.SysCode = 7 Or ModuleCommon.AppInfo.DebugFlag Then
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 1) And &H1) = &H0 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 1) And &H1) = &H0 Then
                         Else
                             lstErr.Add($"300-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 1) And &H2) = &H0 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 1) And &H2) = &H0 Then
                         Else
                             lstErr.Add($"320-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 1) And &H4) = &H0 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 1) And &H4) = &H0 Then
                         Else
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H20) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 5) And &H20) = &H0 Then
                             Else
                                 lstErr.Add($"350-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H10) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 5) And &H10) = &H0 Then
                             Else
                                 lstErr.Add($"351-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H8) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 5) And &H8) = &H0 Then
                             Else
                                 lstErr.Add($"352-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H4) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 5) And &H4) = &H0 Then
                             Else
                                 lstErr.Add($"353-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H2) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 5) And &H2) = &H0 Then
                             Else
                                 lstErr.Add($"354-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H1) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 5) And &H1) = &H0 Then
                             Else
                                 lstErr.Add($"355-{ActCUNo}")
                             End If
@@ -1572,91 +1569,91 @@ Public Class FailRecordACT
                     End If
 
                     If ModuleCommon.SysCode = 5 Or ModuleCommon.SysCode = 8 Or ModuleCommon.AppInfo.DebugFlag Then
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 1) And &H10) = &H0 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 1) And &H10) = &H0 Then
                         Else
                             lstErr.Add($"360-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 5) And &H80) = &H0 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 5) And &H80) = &H0 Then
                         Else
                             lstErr.Add($"420-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 1) And &H20) = &H0 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 1) And &H20) = &H0 Then
                         Else
                             lstErr.Add($"380-{ActCUNo}")
                         End If
 
-                        If (RecData(Idx + ((loop1 - 1) * 6) + 1) And &H40) = &H0 Then
+                        If (RecData(Idx + ((slot - 1) * 6) + 1) And &H40) = &H0 Then
                         Else
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &H20) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 4) And &H20) = &H0 Then
                             Else
                                 lstErr.Add($"400-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &H10) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 4) And &H10) = &H0 Then
                             Else
                                 lstErr.Add($"401-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &H8) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 4) And &H8) = &H0 Then
                             Else
                                 lstErr.Add($"402-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &H4) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 4) And &H4) = &H0 Then
                             Else
                                 lstErr.Add($"403-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &H2) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 4) And &H2) = &H0 Then
                             Else
                                 lstErr.Add($"404-{ActCUNo}")
                             End If
 
-                            If (RecData(Idx + ((loop1 - 1) * 6) + 4) And &H1) = &H0 Then
+                            If (RecData(Idx + ((slot - 1) * 6) + 4) And &H1) = &H0 Then
                             Else
                                 lstErr.Add($"405-{ActCUNo}")
                             End If
                         End If
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 0) And &H80) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 0) And &H80) = &H0 Then
                     Else
                         lstErr.Add($"440-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H4) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H4) = &H0 Then
                     Else
                         lstErr.Add($"450-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H8) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H8) = &H0 Then
                     Else
                         lstErr.Add($"460-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 2) And &H40) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 2) And &H40) = &H0 Then
                     Else
                         lstErr.Add($"470-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H10) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H10) = &H0 Then
                     Else
                         lstErr.Add($"480-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H20) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H20) = &H0 Then
                     Else
                         lstErr.Add($"490-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H40) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H40) = &H0 Then
                     Else
                         lstErr.Add($"500-{ActCUNo}")
                     End If
 
-                    If (RecData(Idx + ((loop1 - 1) * 6) + 3) And &H80) = &H0 Then
+                    If (RecData(Idx + ((slot - 1) * 6) + 3) And &H80) = &H0 Then
                     Else
                         lstErr.Add($"510-{ActCUNo}")
                     End If
@@ -1665,65 +1662,65 @@ Public Class FailRecordACT
             ' 7 + 19 = 26. The RC groups start one byte after the three CU groups end (7 + 18 =
             ' 25), and that byte is ACTMAIN in the offset tables.
             Idx += 19
-            For loop1 As Integer = 1 To 4
-                ' RC loop1 is checked only when its 2-bit field in byte 0 of the block is not 3.
-                If (((RecData(ERoffset + 0) >> ((loop1 - 1) * 2)) And &H3) And &H3) <> &H3 Then
+            For rcNo As Integer = 1 To 4
+                ' Each RC is checked only when its 2-bit field in byte 0 of the block is not 3.
+                If ((RecData(ERoffset + 0) >> ((rcNo - 1) * 2)) And &H3) <> &H3 Then
                     If (RecData(Idx + 0) And &H70) = &H40 Then
-                        lstErr.Add($"060-{loop1}")
+                        lstErr.Add($"060-{rcNo}")
                     End If
 
                     If (RecData(Idx + 0) And &H70) = &H20 Then
-                        lstErr.Add($"070-{loop1}")
+                        lstErr.Add($"070-{rcNo}")
                     End If
 
                     If ((RecData(Idx + 1) And &H38) = &H8 Or (RecData(Idx + 1) And &H38) = &H18) Then
-                        lstErr.Add($"110-{loop1}")
+                        lstErr.Add($"110-{rcNo}")
                     End If
 
                     If ((RecData(Idx + 1) And &H38) = &H10 Or (RecData(Idx + 1) And &H38) = &H20) Then
-                        lstErr.Add($"120-{loop1}")
+                        lstErr.Add($"120-{rcNo}")
                     End If
 
-                    If (RecData(Idx + 1) And &H38) = CU_ERRDETAIL_POINT_KE67 Then
-                        lstErr.Add($"130-{loop1}")
+                    If (RecData(Idx + 1) And &H38) = &H28 Then
+                        lstErr.Add($"130-{rcNo}")
                     End If
 
                     If ((RecData(Idx + 1) And &H7) = &H1 Or (RecData(Idx + 1) And &H7) = &H3) Then
-                        lstErr.Add($"140-{loop1}")
+                        lstErr.Add($"140-{rcNo}")
                     End If
 
                     If ((RecData(Idx + 1) And &H7) = &H2 Or (RecData(Idx + 1) And &H7) = &H4) Then
-                        lstErr.Add($"150-{loop1}")
+                        lstErr.Add($"150-{rcNo}")
                     End If
 
                     If (RecData(Idx + 1) And &H7) = &H5 Then
-                        lstErr.Add($"160-{loop1}")
+                        lstErr.Add($"160-{rcNo}")
                     End If
 
                     If (RecData(Idx + 0) And &H80) = &H0 Then
                     Else
-                        lstErr.Add($"190-{loop1}")
+                        lstErr.Add($"190-{rcNo}")
                     End If
 
                     If (RecData(Idx + 1) And &H40) = &H0 Then
                     Else
-                        lstErr.Add($"210-{loop1}")
+                        lstErr.Add($"210-{rcNo}")
                     End If
 
                     If (RecData(Idx + 1) And &H80) = &H0 Then
                     Else
-                        lstErr.Add($"220-{loop1}")
+                        lstErr.Add($"220-{rcNo}")
                     End If
 
                     If (RecData(Idx + 0) And &H1) = &H0 Then
                     Else
-                        lstErr.Add($"230-{loop1}")
+                        lstErr.Add($"230-{rcNo}")
                     End If
 
 
                     If (RecData(Idx + 0) And &H2) = &H0 Then
                     Else
-                        lstErr.Add($"240-{loop1}")
+                        lstErr.Add($"240-{rcNo}")
                     End If
                 End If
                 ' Idx advances even for a skipped RC, so later RCs keep their positions.
@@ -2752,7 +2749,7 @@ Public Class FailRecordACT
         Idx += 26
         For j As Integer = 1 To 4
             ' RC j is checked only when its 2-bit field in byte 0 of the block is not 3.
-            If (((RecData(ERoffset + 0) >> ((j - 1) * 2)) And &H3) And &H3) <> &H3 Then
+            If ((RecData(ERoffset + 0) >> ((j - 1) * 2)) And &H3) <> &H3 Then
                 If (RecData(Idx + 0) And &H70) = &H40 Then
                     Codes.Add($"060-{j}")
                 End If
@@ -2769,7 +2766,7 @@ Public Class FailRecordACT
                     Codes.Add($"120-{j}")
                 End If
 
-                If (RecData(Idx + 1) And &H38) = CU_ERRDETAIL_POINT_KE67 Then
+                If (RecData(Idx + 1) And &H38) = &H28 Then
                     Codes.Add($"130-{j}")
                 End If
 
@@ -2830,9 +2827,7 @@ Public Class FailRecordACT
                 {&H3, My.Resources.LogMessages.E_NONE}
             }
 
-        ' And binds looser than *, so the shift is ((No - 1) * 2) And 7, which is 0, 2, 4 or 6 for
-        ' No 1-4.
-        Data >>= ((No - 1) * 2) And &H7
+        Data >>= (No - 1) * 2
         Return ret & dic(Data And &H3)
     End Function
 
@@ -2860,7 +2855,7 @@ Public Class FailRecordACT
                 ret = String.Format(My.Resources.LogMessages.F_Status_CS)
         End Select
 
-        Data >>= ((No - 1) * 2) And &H7
+        Data >>= (No - 1) * 2
         Return ret & dic(Data And &H3)
     End Function
 
@@ -2871,47 +2866,47 @@ Public Class FailRecordACT
     ''' ACT-CU3(右レバー)が起動している場合には[ACT-CU6]として扱う。
     ''' ACT-CU3(右レバー)が起動していない場合には[ACT-CU8]として扱う。
     ''' </summary>
-    Private Function ChangeCUNo(ByVal Node As Integer, ByVal Idx As Integer) As String
+    Private Function ChangeCUNo(ByVal Node As Integer, ByVal Slot As Integer) As Integer
         ' Returns 0 for a Node other than 0, 5, 6 or 7, or for a slot outside 1-3.
-        Dim tmp As Integer = 0
+        Dim CUNo As Integer = 0
         Select Case Node
             Case 0 'CH
                 '[87]:ACT-CU1  [5]:ACT-CU6  [6]:ACT-CU7  [7]:ACT-CU8
-                If Idx = 1 Then '[ACT-CU1]は[ACT-CU8]を示す
-                    tmp = 8
-                ElseIf Idx = 2 Then '[ACT-CU2]は[ACT-CU6]を示す
-                    tmp = 6
-                ElseIf Idx = 3 Then '[ACT-CU3]は[ACT-CU7]を示す
-                    tmp = 7
+                If Slot = 1 Then '[ACT-CU1]は[ACT-CU8]を示す
+                    CUNo = 8
+                ElseIf Slot = 2 Then '[ACT-CU2]は[ACT-CU6]を示す
+                    CUNo = 6
+                ElseIf Slot = 3 Then '[ACT-CU3]は[ACT-CU7]を示す
+                    CUNo = 7
                 End If
             Case 5 'L-CH
                 '[85]:ACT-CU1  [5]:ACT-CU6  [6]:ACT-CU7  [7]:ACT-CU8
-                If Idx = 1 Then
-                    tmp = 5
-                ElseIf Idx = 2 Then '[ACT-CU2]は[ACT-CU6]を示す('[5]
-                    tmp = 6
-                ElseIf Idx = 3 Then '[ACT-CU3]は[ACT-CU7]を示す('[6]
-                    tmp = 7
+                If Slot = 1 Then
+                    CUNo = 5
+                ElseIf Slot = 2 Then '[ACT-CU2]は[ACT-CU6]を示す('[5]
+                    CUNo = 6
+                ElseIf Slot = 3 Then '[ACT-CU3]は[ACT-CU7]を示す('[6]
+                    CUNo = 7
                 End If
             Case 6 'R-CH
                 '[85]:ACT-CU1  [88]:ACT-CU5  [6]:ACT-CU7  [7]:ACT-CU8
-                If Idx = 1 Then
-                    tmp = 5
-                ElseIf Idx = 2 Then '[ACT-CU2]は[ACT-CU8]を示す('[88]
-                    tmp = 8
-                ElseIf Idx = 3 Then '[ACT-CU3]は[ACT-CU7]を示す('[6]
-                    tmp = 7
+                If Slot = 1 Then
+                    CUNo = 5
+                ElseIf Slot = 2 Then '[ACT-CU2]は[ACT-CU8]を示す('[88]
+                    CUNo = 8
+                ElseIf Slot = 3 Then '[ACT-CU3]は[ACT-CU7]を示す('[6]
+                    CUNo = 7
                 End If
             Case 7 'DCH
                 '[85]:ACT-CU1  [88]:ACT-CU5  [89]:ACT-CU6  [7]:ACT-CU8
-                If Idx = 1 Then
-                    tmp = 5
-                ElseIf Idx = 2 Then '[ACT-CU2]は[ACT-CU8]を示す('[88]
-                    tmp = 8
-                ElseIf Idx = 3 Then '[ACT-CU3]は[ACT-CU6]を示す('[89]
-                    tmp = 6
+                If Slot = 1 Then
+                    CUNo = 5
+                ElseIf Slot = 2 Then '[ACT-CU2]は[ACT-CU8]を示す('[88]
+                    CUNo = 8
+                ElseIf Slot = 3 Then '[ACT-CU3]は[ACT-CU6]を示す('[89]
+                    CUNo = 6
                 End If
         End Select
-        Return tmp
+        Return CUNo
     End Function
 End Class
