@@ -287,9 +287,9 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_Operation
-        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(28)), "-")
-        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(28)), "-")
-        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(28)), "-")
+        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA)), "-")
+        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA)), "-")
+        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA)), "-")
         dt.Rows.Add(dr)
 
         ' Byte 0 holds four 2-bit fields, one per row. STStatus picks field i.
@@ -317,16 +317,16 @@ Public Class FailRecordACT
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol1
         ' The helpers take the high byte first, because the record stores each two-byte value low
         ' byte first (8, then 9).
-        dr("current") = If(CurrentFlag, PowerString(CurrentData(9), CurrentData(8)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString(PrevHarfData(9), PrevHarfData(8)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString(PrevOneData(9), PrevOneData(8)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString(CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol2
-        dr("current") = If(CurrentFlag, PowerString(CurrentData(11), CurrentData(10)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString(PrevHarfData(11), PrevHarfData(10)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString(PrevOneData(11), PrevOneData(10)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString(CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD)) & "V", "-")
         dt.Rows.Add(dr)
 
         ' Byte 27 is read as the shift output only here. Under the SysCode 5 rows the same byte is
@@ -373,9 +373,9 @@ Public Class FailRecordACT
         If ModuleCommon.SysCode = 5 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
             dr("header") = My.Resources.LogMessages.T_CU_ShiftVol
-            dr("current") = If(CurrentFlag, ValueString(CurrentData(13), CurrentData(12)) & "V", "-")
-            dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(13), PrevHarfData(12)) & "V", "-")
-            dr("one") = If(PreOneFlag, ValueString(PrevOneData(13), PrevOneData(12)) & "V", "-")
+            dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_SHIFTMOTERAD + 1), CurrentData(OFFSET_CU_HISTORY_SHIFTMOTERAD)) & "V", "-")
+            dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_SHIFTMOTERAD + 1), PrevHarfData(OFFSET_CU_HISTORY_SHIFTMOTERAD)) & "V", "-")
+            dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_SHIFTMOTERAD + 1), PrevOneData(OFFSET_CU_HISTORY_SHIFTMOTERAD)) & "V", "-")
             dt.Rows.Add(dr)
         ElseIf ModuleCommon.SysCode = 6 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
@@ -390,9 +390,9 @@ Public Class FailRecordACT
         If ModuleCommon.SysCode = 5 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
             dr("header") = My.Resources.LogMessages.T_CU_ThrottleVol
-            dr("current") = If(CurrentFlag, ValueString(CurrentData(15), CurrentData(14)) & "V", "-")
-            dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(15), PrevHarfData(14)) & "V", "-")
-            dr("one") = If(PreOneFlag, ValueString(PrevOneData(15), PrevOneData(14)) & "V", "-")
+            dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_THROTTLEMOTERAD + 1), CurrentData(OFFSET_CU_HISTORY_THROTTLEMOTERAD)) & "V", "-")
+            dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_THROTTLEMOTERAD + 1), PrevHarfData(OFFSET_CU_HISTORY_THROTTLEMOTERAD)) & "V", "-")
+            dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_THROTTLEMOTERAD + 1), PrevOneData(OFFSET_CU_HISTORY_THROTTLEMOTERAD)) & "V", "-")
             dt.Rows.Add(dr)
         ElseIf ModuleCommon.SysCode = 6 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
@@ -407,9 +407,9 @@ Public Class FailRecordACT
         If ModuleCommon.SysCode = 5 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
             dr("header") = My.Resources.LogMessages.T_CU_ShiftAmp
-            dr("current") = If(CurrentFlag, MoterAmpereString(CurrentData(25), CurrentData(24)) & "A", "-")
-            dr("harf") = If(PreHarfFlag, MoterAmpereString(PrevHarfData(25), PrevHarfData(24)) & "A", "-")
-            dr("one") = If(PreOneFlag, MoterAmpereString(PrevOneData(25), PrevOneData(24)) & "A", "-")
+            dr("current") = If(CurrentFlag, MoterAmpereString(CurrentData(OFFSET_CU_HISTORY_SHIFTMOTERCURRENTAD + 1), CurrentData(OFFSET_CU_HISTORY_SHIFTMOTERCURRENTAD)) & "A", "-")
+            dr("harf") = If(PreHarfFlag, MoterAmpereString(PrevHarfData(OFFSET_CU_HISTORY_SHIFTMOTERCURRENTAD + 1), PrevHarfData(OFFSET_CU_HISTORY_SHIFTMOTERCURRENTAD)) & "A", "-")
+            dr("one") = If(PreOneFlag, MoterAmpereString(PrevOneData(OFFSET_CU_HISTORY_SHIFTMOTERCURRENTAD + 1), PrevOneData(OFFSET_CU_HISTORY_SHIFTMOTERCURRENTAD)) & "A", "-")
             dt.Rows.Add(dr)
         ElseIf ModuleCommon.SysCode = 6 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
@@ -434,9 +434,9 @@ Public Class FailRecordACT
         If ModuleCommon.SysCode = 5 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
             dr("header") = My.Resources.LogMessages.T_CU_ThrottleAmp
-            dr("current") = If(CurrentFlag, MoterAmpereString(CurrentData(27), CurrentData(26)) & "A", "-")
-            dr("harf") = If(PreHarfFlag, MoterAmpereString(PrevHarfData(27), PrevHarfData(26)) & "A", "-")
-            dr("one") = If(PreOneFlag, MoterAmpereString(PrevOneData(27), PrevOneData(26)) & "A", "-")
+            dr("current") = If(CurrentFlag, MoterAmpereString(CurrentData(OFFSET_CU_HISTORY_THROTTLEMOTERCURRENTAD + 1), CurrentData(OFFSET_CU_HISTORY_THROTTLEMOTERCURRENTAD)) & "A", "-")
+            dr("harf") = If(PreHarfFlag, MoterAmpereString(PrevHarfData(OFFSET_CU_HISTORY_THROTTLEMOTERCURRENTAD + 1), PrevHarfData(OFFSET_CU_HISTORY_THROTTLEMOTERCURRENTAD)) & "A", "-")
+            dr("one") = If(PreOneFlag, MoterAmpereString(PrevOneData(OFFSET_CU_HISTORY_THROTTLEMOTERCURRENTAD + 1), PrevOneData(OFFSET_CU_HISTORY_THROTTLEMOTERCURRENTAD)) & "A", "-")
             dt.Rows.Add(dr)
         ElseIf ModuleCommon.SysCode = 6 Or ModuleCommon.AppInfo.DebugFlag Then
             dr = dt.NewRow
@@ -450,23 +450,23 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcLeftLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(17), CurrentData(16)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(17), PrevHarfData(16)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(17), PrevOneData(16)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD + 1), CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD + 1), PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD + 1), PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcRightLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(19), CurrentData(18)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(19), PrevHarfData(18)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(19), PrevOneData(18)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD + 1), CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD + 1), PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD + 1), PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_LeftOpen
-        dr("current") = If(CurrentFlag And bSentrySensor, ValueString(CurrentData(5), CurrentData(4)) & "V", "-")
-        dr("harf") = If(PreHarfFlag And bSentrySensor, ValueString(PrevHarfData(5), PrevHarfData(4)) & "V", "-")
-        dr("one") = If(PreOneFlag And bSentrySensor, ValueString(PrevOneData(5), PrevOneData(4)) & "V", "-")
+        dr("current") = If(CurrentFlag And bSentrySensor, ValueString(CurrentData(OFFSET_CU_HISTORY_HDYLEFTAD + 1), CurrentData(OFFSET_CU_HISTORY_HDYLEFTAD)) & "V", "-")
+        dr("harf") = If(PreHarfFlag And bSentrySensor, ValueString(PrevHarfData(OFFSET_CU_HISTORY_HDYLEFTAD + 1), PrevHarfData(OFFSET_CU_HISTORY_HDYLEFTAD)) & "V", "-")
+        dr("one") = If(PreOneFlag And bSentrySensor, ValueString(PrevOneData(OFFSET_CU_HISTORY_HDYLEFTAD + 1), PrevOneData(OFFSET_CU_HISTORY_HDYLEFTAD)) & "V", "-")
         dt.Rows.Add(dr)
 
         Return dt
@@ -484,9 +484,9 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_Operation
-        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(33)), "-")
-        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(33)), "-")
-        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(33)), "-")
+        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG)), "-")
+        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG)), "-")
+        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG)), "-")
         dt.Rows.Add(dr)
 
         For i As Integer = 1 To 4
@@ -509,53 +509,53 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_MotorAmp
-        dr("current") = If(CurrentFlag, MoterAmpereString_KE67XG(CurrentData(7), CurrentData(6)) & "A", "-")
-        dr("harf") = If(PreHarfFlag, MoterAmpereString_KE67XG(PrevHarfData(7), PrevHarfData(6)) & "A", "-")
-        dr("one") = If(PreOneFlag, MoterAmpereString_KE67XG(PrevOneData(7), PrevOneData(6)) & "A", "-")
+        dr("current") = If(CurrentFlag, MoterAmpereString_KE67XG(CurrentData(OFFSET_CU_HISTORY_MOTERCURRENTAD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_MOTERCURRENTAD_6XG)) & "A", "-")
+        dr("harf") = If(PreHarfFlag, MoterAmpereString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_MOTERCURRENTAD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_MOTERCURRENTAD_6XG)) & "A", "-")
+        dr("one") = If(PreOneFlag, MoterAmpereString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_MOTERCURRENTAD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_MOTERCURRENTAD_6XG)) & "A", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ActSensor1
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(9), CurrentData(8)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(9), PrevHarfData(8)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(9), PrevOneData(8)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_ACTSENSOR1AD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_ACTSENSOR1AD_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR1AD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR1AD_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR1AD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR1AD_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ActSensor2
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(11), CurrentData(10)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(11), PrevHarfData(10)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(11), PrevOneData(10)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_ACTSENSOR2AD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_ACTSENSOR2AD_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR2AD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR2AD_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR2AD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR2AD_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol1
-        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(13), CurrentData(12)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(13), PrevHarfData(12)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(13), PrevOneData(12)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol2
-        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(15), CurrentData(14)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(15), PrevHarfData(14)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(15), PrevOneData(14)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         'スロットルモータ出力
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ThrottleOutVoltage
-        dr("current") = If(CurrentFlag, ThrottleVoltageString_KE67XG(CurrentData(25), CurrentData(24)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ThrottleVoltageString_KE67XG(PrevHarfData(25), PrevHarfData(24)) & "V", "-")
-        dr("one") = If(PreOneFlag, ThrottleVoltageString_KE67XG(PrevOneData(25), PrevOneData(24)) & "V", "-")
+        dr("current") = If(CurrentFlag, ThrottleVoltageString_KE67XG(CurrentData(OFFSET_CU_HISTORY_THROTTLEVOLTAGE_6XG + 1), CurrentData(OFFSET_CU_HISTORY_THROTTLEVOLTAGE_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ThrottleVoltageString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_THROTTLEVOLTAGE_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_THROTTLEVOLTAGE_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ThrottleVoltageString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_THROTTLEVOLTAGE_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_THROTTLEVOLTAGE_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         'スロットルモータ電流
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ThrottleOutCurrent
-        dr("current") = If(CurrentFlag, ThrottleCurrentString_KE67XG(CurrentData(27), CurrentData(26)) & "mA", "-")
-        dr("harf") = If(PreHarfFlag, ThrottleCurrentString_KE67XG(PrevHarfData(27), PrevHarfData(26)) & "mA", "-")
-        dr("one") = If(PreOneFlag, ThrottleCurrentString_KE67XG(PrevOneData(27), PrevOneData(26)) & "mA", "-")
+        dr("current") = If(CurrentFlag, ThrottleCurrentString_KE67XG(CurrentData(OFFSET_CU_HISTORY_THROTTLECURRENT_6XG + 1), CurrentData(OFFSET_CU_HISTORY_THROTTLECURRENT_6XG)) & "mA", "-")
+        dr("harf") = If(PreHarfFlag, ThrottleCurrentString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_THROTTLECURRENT_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_THROTTLECURRENT_6XG)) & "mA", "-")
+        dr("one") = If(PreOneFlag, ThrottleCurrentString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_THROTTLECURRENT_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_THROTTLECURRENT_6XG)) & "mA", "-")
         dt.Rows.Add(dr)
 
         'スロットルモータPWM
@@ -564,44 +564,44 @@ Public Class FailRecordACT
         ' Same PWM scaling from bytes 28 and 29. Example: &HE8, &H03 is 1000, which shows as
         ' "100%".
         Dim Throttle_PWM As Short
-        Throttle_PWM = CurrentData(29)
-        Throttle_PWM = CType(((Throttle_PWM << 8) + CurrentData(28)) / 10, Short)
+        Throttle_PWM = CurrentData(OFFSET_CU_HISTORY_THROTTLEPWM_6XG + 1)
+        Throttle_PWM = CType(((Throttle_PWM << 8) + CurrentData(OFFSET_CU_HISTORY_THROTTLEPWM_6XG)) / 10, Short)
         dr("current") = If(CurrentFlag, Throttle_PWM.ToString & "%", "-")
-        Throttle_PWM = PrevHarfData(29)
-        Throttle_PWM = CType(((Throttle_PWM << 8) + PrevHarfData(28)) / 10, Short)
+        Throttle_PWM = PrevHarfData(OFFSET_CU_HISTORY_THROTTLEPWM_6XG + 1)
+        Throttle_PWM = CType(((Throttle_PWM << 8) + PrevHarfData(OFFSET_CU_HISTORY_THROTTLEPWM_6XG)) / 10, Short)
         dr("harf") = If(PreHarfFlag, Throttle_PWM.ToString & "%", "-")
-        Throttle_PWM = PrevOneData(29)
-        Throttle_PWM = CType(((Throttle_PWM << 8) + PrevOneData(28)) / 10, Short)
+        Throttle_PWM = PrevOneData(OFFSET_CU_HISTORY_THROTTLEPWM_6XG + 1)
+        Throttle_PWM = CType(((Throttle_PWM << 8) + PrevOneData(OFFSET_CU_HISTORY_THROTTLEPWM_6XG)) / 10, Short)
         dr("one") = If(PreOneFlag, Throttle_PWM.ToString & "%", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ThrottleOutCan
         ' Byte 32 is scaled by 0.4, so 250 shows as "100%".
-        dr("current") = If(CurrentFlag, (CurrentData(32) * 0.4).ToString & "%", "-")
-        dr("harf") = If(PreHarfFlag, (PrevHarfData(32) * 0.4).ToString & "%", "-")
-        dr("one") = If(PreOneFlag, (PrevOneData(32) * 0.4).ToString & "%", "-")
+        dr("current") = If(CurrentFlag, (CurrentData(OFFSET_CU_HISTORY_THROTTLECAN_6XG) * 0.4).ToString & "%", "-")
+        dr("harf") = If(PreHarfFlag, (PrevHarfData(OFFSET_CU_HISTORY_THROTTLECAN_6XG) * 0.4).ToString & "%", "-")
+        dr("one") = If(PreOneFlag, (PrevOneData(OFFSET_CU_HISTORY_THROTTLECAN_6XG) * 0.4).ToString & "%", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcLeftLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(17), CurrentData(16)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(17), PrevHarfData(16)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(17), PrevOneData(16)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcRightLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(19), CurrentData(18)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(19), PrevHarfData(18)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(19), PrevOneData(18)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_LeftOpen
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(5), CurrentData(4)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(5), PrevHarfData(4)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(5), PrevOneData(4)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_HDYAD_6XG + 1), CurrentData(OFFSET_CU_HISTORY_HDYAD_6XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_HDYAD_6XG + 1), PrevHarfData(OFFSET_CU_HISTORY_HDYAD_6XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_HDYAD_6XG + 1), PrevOneData(OFFSET_CU_HISTORY_HDYAD_6XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         Return dt
@@ -619,9 +619,9 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_Operation
-        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(33)), "-")
-        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(33)), "-")
-        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(33)), "-")
+        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_7XG)), "-")
+        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA_7XG)), "-")
+        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA_7XG)), "-")
         dt.Rows.Add(dr)
 
         For i As Integer = 1 To 4
@@ -644,37 +644,37 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_MotorAmp
-        dr("current") = If(CurrentFlag, MoterAmpereString_KE67XG(CurrentData(7), CurrentData(6)) & "A", "-")
-        dr("harf") = If(PreHarfFlag, MoterAmpereString_KE67XG(PrevHarfData(7), PrevHarfData(6)) & "A", "-")
-        dr("one") = If(PreOneFlag, MoterAmpereString_KE67XG(PrevOneData(7), PrevOneData(6)) & "A", "-")
+        dr("current") = If(CurrentFlag, MoterAmpereString_KE67XG(CurrentData(OFFSET_CU_HISTORY_MOTERCURRENTAD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_MOTERCURRENTAD_7XG)) & "A", "-")
+        dr("harf") = If(PreHarfFlag, MoterAmpereString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_MOTERCURRENTAD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_MOTERCURRENTAD_7XG)) & "A", "-")
+        dr("one") = If(PreOneFlag, MoterAmpereString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_MOTERCURRENTAD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_MOTERCURRENTAD_7XG)) & "A", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ActSensor1
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(9), CurrentData(8)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(9), PrevHarfData(8)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(9), PrevOneData(8)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_ACTSENSOR1AD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_ACTSENSOR1AD_7XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR1AD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR1AD_7XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR1AD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR1AD_7XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ActSensor2
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(11), CurrentData(10)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(11), PrevHarfData(10)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(11), PrevOneData(10)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_ACTSENSOR2AD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_ACTSENSOR2AD_7XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR2AD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR2AD_7XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR2AD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR2AD_7XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol1
-        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(13), CurrentData(12)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(13), PrevHarfData(12)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(13), PrevOneData(12)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD_7XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD_7XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD_7XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol2
-        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(15), CurrentData(14)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(15), PrevHarfData(14)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(15), PrevOneData(14)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD_7XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD_7XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD_7XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         'シフトモータ出力
@@ -682,7 +682,7 @@ Public Class FailRecordACT
         dr("header") = My.Resources.LogMessages.T_CU_ShiftOutCan
         Dim ShiftType As String = "-"
         ' Only 0, 100 and 156 are named, and any other value shows "-".
-        Select Case CurrentData(32)
+        Select Case CurrentData(OFFSET_CU_HISTORY_SHIFTCAN_7XG)
             Case 0
                 ShiftType = "N"
             Case 100
@@ -692,7 +692,7 @@ Public Class FailRecordACT
         End Select
         dr("current") = If(CurrentFlag, ShiftType, "-")
         ShiftType = "-"
-        Select Case PrevHarfData(32)
+        Select Case PrevHarfData(OFFSET_CU_HISTORY_SHIFTCAN_7XG)
             Case 0
                 ShiftType = "N"
             Case 100
@@ -702,7 +702,7 @@ Public Class FailRecordACT
         End Select
         dr("harf") = If(PreHarfFlag, ShiftType, "-")
         ShiftType = "-"
-        Select Case PrevOneData(32)
+        Select Case PrevOneData(OFFSET_CU_HISTORY_SHIFTCAN_7XG)
             Case 0
                 ShiftType = "N"
             Case 100
@@ -715,23 +715,23 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcLeftLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(17), CurrentData(16)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(17), PrevHarfData(16)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(17), PrevOneData(16)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD_7XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD_7XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD_7XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcRightLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(19), CurrentData(18)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(19), PrevHarfData(18)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(19), PrevOneData(18)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD_7XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD_7XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD_7XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_LeftOpen
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(5), CurrentData(4)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(5), PrevHarfData(4)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(5), PrevOneData(4)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_HDYAD_7XG + 1), CurrentData(OFFSET_CU_HISTORY_HDYAD_7XG)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_HDYAD_7XG + 1), PrevHarfData(OFFSET_CU_HISTORY_HDYAD_7XG)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_HDYAD_7XG + 1), PrevOneData(OFFSET_CU_HISTORY_HDYAD_7XG)) & "V", "-")
         dt.Rows.Add(dr)
 
         Return dt
@@ -749,9 +749,9 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_Operation
-        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(33)), "-")
-        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(33)), "-")
-        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(33)), "-")
+        dr("current") = If(CurrentFlag, ModuleCommon.AppInfo.SAName(CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_NONE)), "-")
+        dr("harf") = If(PreHarfFlag, ModuleCommon.AppInfo.SAName(PrevHarfData(OFFSET_CU_HISTORY_CONTROLNODESA_NONE)), "-")
+        dr("one") = If(PreOneFlag, ModuleCommon.AppInfo.SAName(PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA_NONE)), "-")
         dt.Rows.Add(dr)
 
         For i As Integer = 1 To 4
@@ -774,58 +774,58 @@ Public Class FailRecordACT
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_MotorAmp
-        dr("current") = If(CurrentFlag, MoterAmpereString_KE67XG(CurrentData(7), CurrentData(6)) & "A", "-")
-        dr("harf") = If(PreHarfFlag, MoterAmpereString_KE67XG(PrevHarfData(7), PrevHarfData(6)) & "A", "-")
-        dr("one") = If(PreOneFlag, MoterAmpereString_KE67XG(PrevOneData(7), PrevOneData(6)) & "A", "-")
+        dr("current") = If(CurrentFlag, MoterAmpereString_KE67XG(CurrentData(OFFSET_CU_HISTORY_MOTERCURRENTAD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_MOTERCURRENTAD_NONE)) & "A", "-")
+        dr("harf") = If(PreHarfFlag, MoterAmpereString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_MOTERCURRENTAD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_MOTERCURRENTAD_NONE)) & "A", "-")
+        dr("one") = If(PreOneFlag, MoterAmpereString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_MOTERCURRENTAD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_MOTERCURRENTAD_NONE)) & "A", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ActSensor1
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(9), CurrentData(8)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(9), PrevHarfData(8)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(9), PrevOneData(8)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_ACTSENSOR1AD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_ACTSENSOR1AD_NONE)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR1AD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR1AD_NONE)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR1AD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR1AD_NONE)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_ActSensor2
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(11), CurrentData(10)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(11), PrevHarfData(10)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(11), PrevOneData(10)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_ACTSENSOR2AD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_ACTSENSOR2AD_NONE)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR2AD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_ACTSENSOR2AD_NONE)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR2AD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_ACTSENSOR2AD_NONE)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol1
-        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(13), CurrentData(12)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(13), PrevHarfData(12)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(13), PrevOneData(12)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT1AD_NONE)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT1AD_NONE)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT1AD_NONE)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_UnitVol2
-        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(15), CurrentData(14)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(15), PrevHarfData(14)) & "V", "-")
-        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(15), PrevOneData(14)) & "V", "-")
+        dr("current") = If(CurrentFlag, PowerString_KE67XG(CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_POWERVOLT2AD_NONE)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, PowerString_KE67XG(PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_POWERVOLT2AD_NONE)) & "V", "-")
+        dr("one") = If(PreOneFlag, PowerString_KE67XG(PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_POWERVOLT2AD_NONE)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcLeftLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(17), CurrentData(16)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(17), PrevHarfData(16)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(17), PrevOneData(16)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_LEFTLEVERAD_NONE)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_LEFTLEVERAD_NONE)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_LEFTLEVERAD_NONE)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_RcRightLever
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(19), CurrentData(18)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(19), PrevHarfData(18)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(19), PrevOneData(18)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_RIGHTLEVERAD_NONE)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_RIGHTLEVERAD_NONE)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_RIGHTLEVERAD_NONE)) & "V", "-")
         dt.Rows.Add(dr)
 
         dr = dt.NewRow
         dr("header") = My.Resources.LogMessages.T_CU_LeftOpen
-        dr("current") = If(CurrentFlag, ValueString(CurrentData(5), CurrentData(4)) & "V", "-")
-        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(5), PrevHarfData(4)) & "V", "-")
-        dr("one") = If(PreOneFlag, ValueString(PrevOneData(5), PrevOneData(4)) & "V", "-")
+        dr("current") = If(CurrentFlag, ValueString(CurrentData(OFFSET_CU_HISTORY_HDYAD_NONE + 1), CurrentData(OFFSET_CU_HISTORY_HDYAD_NONE)) & "V", "-")
+        dr("harf") = If(PreHarfFlag, ValueString(PrevHarfData(OFFSET_CU_HISTORY_HDYAD_NONE + 1), PrevHarfData(OFFSET_CU_HISTORY_HDYAD_NONE)) & "V", "-")
+        dr("one") = If(PreOneFlag, ValueString(PrevOneData(OFFSET_CU_HISTORY_HDYAD_NONE + 1), PrevOneData(OFFSET_CU_HISTORY_HDYAD_NONE)) & "V", "-")
         dt.Rows.Add(dr)
 
         Return dt
@@ -854,14 +854,14 @@ Public Class FailRecordACT
     ''' </summary>
     Private Sub Analize_45XG()
         '点検状態
-        NodeSA = RecData(8) '点検状態のSA取得
+        NodeSA = RecData(OFFSET_CU_HISTORY_NODESA) '点検状態のSA取得
 
         '環境設定
         _ConfigSetting = New Dictionary(Of Integer, Byte)
-        _ConfigSetting.Add(0, RecData(9))
-        _ConfigSetting.Add(1, RecData(10))
-        _ConfigSetting.Add(2, RecData(11))
-        _ConfigSetting.Add(3, RecData(12))
+        _ConfigSetting.Add(0, RecData(OFFSET_CU_HISTORY_SETTING))
+        _ConfigSetting.Add(1, RecData(OFFSET_CU_HISTORY_SETTING + 1))
+        _ConfigSetting.Add(2, RecData(OFFSET_CU_HISTORY_SETTING + 2))
+        _ConfigSetting.Add(3, RecData(OFFSET_CU_HISTORY_SETTING + 3))
 
         CUVersions = New List(Of Tuple(Of String, String))
         ' Only node types listed in AppInfo.NodeTypes get a version entry, in that collection's
@@ -872,28 +872,28 @@ Public Class FailRecordACT
                     Case 0 'ACT-CU1
                         ' Both bytes &HFF or both &H00 means no version and shows "----".
                         ' Otherwise the two bytes print as hex, e.g. &H01, &H2A gives "012A".
-                        If ((RecData(13) = 255) And (RecData(14) = 255)) Or ((RecData(13) = 0) And (RecData(14) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU1) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU1 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU1) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU1 + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(13).ToString("X2") & RecData(14).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU1).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU1 + 1).ToString("X2")))
                         End If
                     Case 5 'ACT-CU6
-                        If ((RecData(15) = 255) And (RecData(16) = 255)) Or ((RecData(15) = 0) And (RecData(16) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU2) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU2 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU2) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU2 + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(15).ToString("X2") & RecData(16).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU2).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU2 + 1).ToString("X2")))
                         End If
                     Case 6 'ACT-CU7
-                        If ((RecData(17) = 255) And (RecData(18) = 255)) Or ((RecData(17) = 0) And (RecData(18) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU3) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU3 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU3) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU3 + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(17).ToString("X2") & RecData(18).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU3).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU3 + 1).ToString("X2")))
                         End If
                     Case 7 'ACT-CU8
-                        If ((RecData(19) = 255) And (RecData(20) = 255)) Or ((RecData(19) = 0) And (RecData(20) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU4) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU4 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU4) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU4 + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(19).ToString("X2") & RecData(20).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU4).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU4 + 1).ToString("X2")))
                         End If
                 End Select
             End If
@@ -905,28 +905,28 @@ Public Class FailRecordACT
             If val.Value.Item1 = "RC" Then
                 Select Case val.Key
                     Case 1 'NODE-U1
-                        If ((RecData(21) = 255) And (RecData(22) = 255)) Or ((RecData(21) = 0) And (RecData(22) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC1) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC1 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC1) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC1 + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(21).ToString("X2") & RecData(22).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC1).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC1 + 1).ToString("X2")))
                         End If
                     Case 2 'NODE-U2
-                        If ((RecData(23) = 255) And (RecData(24) = 255)) Or ((RecData(23) = 0) And (RecData(24) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC2) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC2 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC2) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC2 + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(23).ToString("X2") & RecData(24).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC2).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC2 + 1).ToString("X2")))
                         End If
                     Case 3 'NODE-U3
-                        If ((RecData(25) = 255) And (RecData(26) = 255)) Or ((RecData(25) = 0) And (RecData(26) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC3) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC3 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC3) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC3 + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(25).ToString("X2") & RecData(26).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC3).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC3 + 1).ToString("X2")))
                         End If
                     Case 4 'NODE-U4
-                        If ((RecData(27) = 255) And (RecData(28) = 255)) Or ((RecData(27) = 0) And (RecData(28) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC4) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC4 + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC4) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC4 + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(27).ToString("X2") & RecData(28).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC4).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC4 + 1).ToString("X2")))
                         End If
                 End Select
             End If
@@ -935,7 +935,7 @@ Public Class FailRecordACT
         ' The five prefix bytes are decoded only if every one is printable ASCII (&H20 to &H7E). A
         ' single bad byte replaces the whole prefix with "XXXXX".
         Dim bASCII As Boolean = True
-        For idx As Integer = 33 To 37
+        For idx As Integer = OFFSET_CU_HISTORY_SERIALUPPER To OFFSET_CU_HISTORY_SERIALUPPER + 4
             If RecData(idx) < &H20 Or RecData(idx) > &H7E Then
                 bASCII = False
                 Exit For
@@ -944,11 +944,11 @@ Public Class FailRecordACT
         If bASCII Then
             Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("shift_jis")
             Dim strArr(4) As Byte
-            strArr(0) = RecData(33)
-            strArr(1) = RecData(34)
-            strArr(2) = RecData(35)
-            strArr(3) = RecData(36)
-            strArr(4) = RecData(37)
+            strArr(0) = RecData(OFFSET_CU_HISTORY_SERIALUPPER)
+            strArr(1) = RecData(OFFSET_CU_HISTORY_SERIALUPPER + 1)
+            strArr(2) = RecData(OFFSET_CU_HISTORY_SERIALUPPER + 2)
+            strArr(3) = RecData(OFFSET_CU_HISTORY_SERIALUPPER + 3)
+            strArr(4) = RecData(OFFSET_CU_HISTORY_SERIALUPPER + 4)
             Me.Serial = enc.GetString(strArr)
         Else
             Me.Serial = "XXXXX"
@@ -956,13 +956,13 @@ Public Class FailRecordACT
         ' The serial number is four bytes, least significant first (29 low, 32 high). All &HFF
         ' means unset and gives "-XXX". Example: 29-32 = &H39, &H30, 0, 0 gives 12345. "000" pads
         ' short numbers, so 7 prints "007".
-        If (RecData(29) = 255) And (RecData(30) = 255) And (RecData(31) = 255) And (RecData(32) = 255) Then
+        If (RecData(OFFSET_CU_HISTORY_SERIALLOWER) = 255) And (RecData(OFFSET_CU_HISTORY_SERIALLOWER + 1) = 255) And (RecData(OFFSET_CU_HISTORY_SERIALLOWER + 2) = 255) And (RecData(OFFSET_CU_HISTORY_SERIALLOWER + 3) = 255) Then
             Me.Serial = Me.Serial & "-" & "XXX"
         Else
-            Dim iSerialNumber As Long = RecData(32)
-            iSerialNumber = (iSerialNumber << 8) + RecData(31)
-            iSerialNumber = (iSerialNumber << 8) + RecData(30)
-            iSerialNumber = (iSerialNumber << 8) + RecData(29)
+            Dim iSerialNumber As Long = RecData(OFFSET_CU_HISTORY_SERIALLOWER + 3)
+            iSerialNumber = (iSerialNumber << 8) + RecData(OFFSET_CU_HISTORY_SERIALLOWER + 2)
+            iSerialNumber = (iSerialNumber << 8) + RecData(OFFSET_CU_HISTORY_SERIALLOWER + 1)
+            iSerialNumber = (iSerialNumber << 8) + RecData(OFFSET_CU_HISTORY_SERIALLOWER)
             Me.Serial = Me.Serial & "-" & iSerialNumber.ToString("000")
         End If
 
@@ -986,44 +986,44 @@ Public Class FailRecordACT
     ''' </summary>
     Private Sub Analize_67XG()
         '点検状態
-        NodeSA = RecData(8) '点検状態のSA取得
+        NodeSA = RecData(OFFSET_CU_HISTORY_NODESA_67XG) '点検状態のSA取得
 
         '環境設定
         _ConfigSetting = New Dictionary(Of Integer, Byte)
-        _ConfigSetting.Add(0, RecData(9))
-        _ConfigSetting.Add(1, RecData(10))
-        _ConfigSetting.Add(2, RecData(11))
-        _ConfigSetting.Add(3, RecData(12))
+        _ConfigSetting.Add(0, RecData(OFFSET_CU_HISTORY_SETTING_67XG))
+        _ConfigSetting.Add(1, RecData(OFFSET_CU_HISTORY_SETTING_67XG + 1))
+        _ConfigSetting.Add(2, RecData(OFFSET_CU_HISTORY_SETTING_67XG + 2))
+        _ConfigSetting.Add(3, RecData(OFFSET_CU_HISTORY_SETTING_67XG + 3))
         ' This layout keeps five setting bytes, one more than the SysCode 5/6 layout.
-        _ConfigSetting.Add(4, RecData(13))
+        _ConfigSetting.Add(4, RecData(OFFSET_CU_HISTORY_SETTING_67XG + 4))
 
         CUVersions = New List(Of Tuple(Of String, String))
         For Each val As KeyValuePair(Of Integer, Tuple(Of String, String, Integer)) In ModuleCommon.AppInfo.NodeTypes
             If val.Value.Item1 = "ACT" Then
                 Select Case val.Key
                     Case 0 'ACT-CU1
-                        If ((RecData(15) = 255) And (RecData(16) = 255)) Or ((RecData(15) = 0) And (RecData(16) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU1_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU1_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU1_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU1_67XG + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(15).ToString("X2") & RecData(16).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU1_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU1_67XG + 1).ToString("X2")))
                         End If
                     Case 5 'ACT-CU5
-                        If ((RecData(17) = 255) And (RecData(18) = 255)) Or ((RecData(17) = 0) And (RecData(18) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU2_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU2_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU2_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU2_67XG + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(17).ToString("X2") & RecData(18).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU2_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU2_67XG + 1).ToString("X2")))
                         End If
                     Case 6 'ACT-CU6
-                        If ((RecData(19) = 255) And (RecData(20) = 255)) Or ((RecData(19) = 0) And (RecData(20) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU3_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU3_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU3_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU3_67XG + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(19).ToString("X2") & RecData(20).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU3_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU3_67XG + 1).ToString("X2")))
                         End If
                     Case 7 'ACT-CU7
-                        If ((RecData(21) = 255) And (RecData(22) = 255)) Or ((RecData(21) = 0) And (RecData(22) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERCU4_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERCU4_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERCU4_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERCU4_67XG + 1) = 0)) Then
                             CUVersions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(21).ToString("X2") & RecData(22).ToString("X2")))
+                            CUVersions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERCU4_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERCU4_67XG + 1).ToString("X2")))
                         End If
                 End Select
             End If
@@ -1034,35 +1034,35 @@ Public Class FailRecordACT
             If val.Value.Item1 = "RC" Then
                 Select Case val.Key
                     Case 1 'NODE-U1
-                        If ((RecData(23) = 255) And (RecData(24) = 255)) Or ((RecData(23) = 0) And (RecData(24) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC1_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC1_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC1_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC1_67XG + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(23).ToString("X2") & RecData(24).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC1_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC1_67XG + 1).ToString("X2")))
                         End If
                     Case 2 'NODE-U2
-                        If ((RecData(25) = 255) And (RecData(26) = 255)) Or ((RecData(25) = 0) And (RecData(26) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC2_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC2_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC2_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC2_67XG + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(25).ToString("X2") & RecData(26).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC2_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC2_67XG + 1).ToString("X2")))
                         End If
                     Case 3 'NODE-U3
-                        If ((RecData(27) = 255) And (RecData(28) = 255)) Or ((RecData(27) = 0) And (RecData(28) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC3_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC3_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC3_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC3_67XG + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(27).ToString("X2") & RecData(28).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC3_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC3_67XG + 1).ToString("X2")))
                         End If
                     Case 4 'NODE-U4
-                        If ((RecData(29) = 255) And (RecData(30) = 255)) Or ((RecData(29) = 0) And (RecData(30) = 0)) Then
+                        If ((RecData(OFFSET_CU_HISTORY_VERRC4_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_VERRC4_67XG + 1) = 255)) Or ((RecData(OFFSET_CU_HISTORY_VERRC4_67XG) = 0) And (RecData(OFFSET_CU_HISTORY_VERRC4_67XG + 1) = 0)) Then
                             Versions.Add(Tuple.Create(val.Value.Item2, "----"))
                         Else
-                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(29).ToString("X2") & RecData(30).ToString("X2")))
+                            Versions.Add(Tuple.Create(val.Value.Item2, RecData(OFFSET_CU_HISTORY_VERRC4_67XG).ToString("X2") & RecData(OFFSET_CU_HISTORY_VERRC4_67XG + 1).ToString("X2")))
                         End If
                 End Select
             End If
         Next
 
         Dim bASCII As Boolean = True
-        For idx As Integer = 35 To 39
+        For idx As Integer = OFFSET_CU_HISTORY_SERIALUPPER_67XG To OFFSET_CU_HISTORY_SERIALUPPER_67XG + 4
             If RecData(idx) < &H20 Or RecData(idx) > &H7E Then
                 bASCII = False
                 Exit For
@@ -1071,30 +1071,30 @@ Public Class FailRecordACT
         If bASCII Then
             Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("shift_jis")
             Dim strArr(4) As Byte
-            strArr(0) = RecData(35)
-            strArr(1) = RecData(36)
-            strArr(2) = RecData(37)
-            strArr(3) = RecData(38)
-            strArr(4) = RecData(39)
+            strArr(0) = RecData(OFFSET_CU_HISTORY_SERIALUPPER_67XG)
+            strArr(1) = RecData(OFFSET_CU_HISTORY_SERIALUPPER_67XG + 1)
+            strArr(2) = RecData(OFFSET_CU_HISTORY_SERIALUPPER_67XG + 2)
+            strArr(3) = RecData(OFFSET_CU_HISTORY_SERIALUPPER_67XG + 3)
+            strArr(4) = RecData(OFFSET_CU_HISTORY_SERIALUPPER_67XG + 4)
             Me.Serial = enc.GetString(strArr)
         Else
             Me.Serial = "XXXXX"
         End If
         ' Same rule with bytes 31-34, where 31 is the low byte.
-        If (RecData(31) = 255) And (RecData(32) = 255) And (RecData(33) = 255) And (RecData(34) = 255) Then
+        If (RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG) = 255) And (RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG + 1) = 255) And (RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG + 2) = 255) And (RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG + 3) = 255) Then
             Me.Serial = Me.Serial & "-" & "XXX"
         Else
-            Dim iSerialNumber As Long = RecData(34)
-            iSerialNumber = (iSerialNumber << 8) + RecData(33)
-            iSerialNumber = (iSerialNumber << 8) + RecData(32)
-            iSerialNumber = (iSerialNumber << 8) + RecData(31)
+            Dim iSerialNumber As Long = RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG + 3)
+            iSerialNumber = (iSerialNumber << 8) + RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG + 2)
+            iSerialNumber = (iSerialNumber << 8) + RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG + 1)
+            iSerialNumber = (iSerialNumber << 8) + RecData(OFFSET_CU_HISTORY_SERIALLOWER_67XG)
             Me.Serial = Me.Serial & "-" & iSerialNumber.ToString("000")
         End If
 
         ' The model byte picks the error decoder: 7 for 6-6xG, 8 for 6-7xG, anything else the
         ' reduced no-model decoding. In this layout the error detail is at block byte 34 and the
         ' control node SA at byte 33.
-        If RecData(14) = 7 Then
+        If RecData(OFFSET_CU_HISTORY_MODEL_67XG) = 7 Then
             If CurrentFlag Then
                 CurrentErrors = Errors_6XG(REC_OFFSET + DataSize * 0 + OFFSET_CU_HISTORY_ACTERRDETAIL_6XG, CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG), REC_OFFSET + DataSize * 0)
             End If
@@ -1104,7 +1104,7 @@ Public Class FailRecordACT
             If PreOneFlag Then
                 PreOneErrors = Errors_6XG(REC_OFFSET + DataSize * 2 + OFFSET_CU_HISTORY_ACTERRDETAIL_6XG, PrevOneData(OFFSET_CU_HISTORY_CONTROLNODESA_6XG), REC_OFFSET + DataSize * 2)
             End If
-        ElseIf RecData(14) = 8 Then
+        ElseIf RecData(OFFSET_CU_HISTORY_MODEL_67XG) = 8 Then
             If CurrentFlag Then
                 CurrentErrors = Errors_7XG(REC_OFFSET + DataSize * 0 + OFFSET_CU_HISTORY_ACTERRDETAIL_7XG, CurrentData(OFFSET_CU_HISTORY_CONTROLNODESA_7XG), REC_OFFSET + DataSize * 0)
             End If

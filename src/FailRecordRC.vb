@@ -6,8 +6,7 @@ Public Class FailRecordRC
     Inherits FailRecord
 
     ''' <summary>
-    ''' Has three roles here: REC_OFFSET, the lowest byte accepted as a serial character, and
-    ''' the masked value 0x20 in the bits 5-6 error test. Changing it changes all three.
+    ''' REC_OFFSET of a CH record.
     ''' </summary>
     Private Const CH_ERRDETAIL_POINT As Integer = &H20
 
@@ -37,7 +36,6 @@ Public Class FailRecordRC
     Private Const OFFSET_CH_HISTORY_RESERVE6 As Byte = &H1F
 
     Public Sub New()
-        ' Uses the same value as the printable-character lower bound and the error mask.
         REC_OFFSET = CH_ERRDETAIL_POINT
     End Sub
 
@@ -173,40 +171,39 @@ Public Class FailRecordRC
 
         ' Set before the empty check, so Device holds byte 8 even for a rejected record.
         ' Errors needs Device for the SN suffix.
-        Me.Device = Me.RecData(8)
+        Me.Device = Me.RecData(OFFSET_CH_HISTORY_NODESA)
 
-        If (Me.RecData(14) = &HFF And
-            Me.RecData(15) = &HFF And
-            Me.RecData(10) = &HFF And
-            Me.RecData(11) = &HFF And
-            Me.RecData(12) = &HFF And
-            Me.RecData(13) = &HFF) Then
+        If (Me.RecData(OFFSET_CH_HISTORY_VERSION) = &HFF And
+            Me.RecData(OFFSET_CH_HISTORY_VERSION + 1) = &HFF And
+            Me.RecData(OFFSET_CH_HISTORY_SERIAL) = &HFF And
+            Me.RecData(OFFSET_CH_HISTORY_SERIAL + 1) = &HFF And
+            Me.RecData(OFFSET_CH_HISTORY_SERIAL + 2) = &HFF And
+            Me.RecData(OFFSET_CH_HISTORY_SERIAL + 3) = &HFF) Then
             Return False
         End If
 
         ' Both bytes 0xFF or both 0x00 give "----". A mixed pair such as 0xFF,0x00 falls
         ' through and gives "FF00".
-        If ((Me.RecData(14) = &HFF And
-             Me.RecData(15) = &HFF) Or
-            (Me.RecData(14) = 0 And
-             Me.RecData(15) = 0)) Then
+        If ((Me.RecData(OFFSET_CH_HISTORY_VERSION) = &HFF And
+             Me.RecData(OFFSET_CH_HISTORY_VERSION + 1) = &HFF) Or
+            (Me.RecData(OFFSET_CH_HISTORY_VERSION) = 0 And
+             Me.RecData(OFFSET_CH_HISTORY_VERSION + 1) = 0)) Then
             Me.Version = "----"
-        ElseIf (Me.RecData(14) And &HF0) = 0 Then
+        ElseIf (Me.RecData(OFFSET_CH_HISTORY_VERSION) And &HF0) = 0 Then
             Me.Version =
-                (CInt(Me.RecData(14)) Or &H50).ToString("X2") &
-                Me.RecData(15).ToString("X2")
+                (CInt(Me.RecData(OFFSET_CH_HISTORY_VERSION)) Or &H50).ToString("X2") &
+                Me.RecData(OFFSET_CH_HISTORY_VERSION + 1).ToString("X2")
         Else
             Me.Version =
-                Me.RecData(14).ToString("X2") &
-                Me.RecData(15).ToString("X2")
+                Me.RecData(OFFSET_CH_HISTORY_VERSION).ToString("X2") &
+                Me.RecData(OFFSET_CH_HISTORY_VERSION + 1).ToString("X2")
         End If
 
         Dim IsString As Boolean = True
-        ' The five serial characters are read at the LED offsets counted from the start of
-        ' RecData, not from a snapshot block. Every byte must be in 0x20-0x7E, or the prefix
+        ' Every byte of the five-character serial prefix must be in 0x20-0x7E, or the prefix
         ' becomes "XXXXX".
-        For i As Integer = OFFSET_CH_HISTORY_LED1 To OFFSET_CH_HISTORY_LED5
-            If Me.RecData(i) < CH_ERRDETAIL_POINT Or Me.RecData(i) > &H7E Then
+        For i As Integer = OFFSET_CH_HISTORY_SERIALUPPER To OFFSET_CH_HISTORY_SERIALUPPER + 4
+            If Me.RecData(i) < &H20 Or Me.RecData(i) > &H7E Then
                 IsString = False
                 Exit For
             End If
@@ -215,28 +212,28 @@ Public Class FailRecordRC
         If IsString Then
             Me.Serial =
                 System.Text.Encoding.GetEncoding("shift_jis").GetString(
-                    New Byte() {Me.RecData(OFFSET_CH_HISTORY_LED1),
-                                Me.RecData(OFFSET_CH_HISTORY_LED2),
-                                Me.RecData(OFFSET_CH_HISTORY_LED3),
-                                Me.RecData(OFFSET_CH_HISTORY_LED4),
-                                Me.RecData(OFFSET_CH_HISTORY_LED5)})
+                    New Byte() {Me.RecData(OFFSET_CH_HISTORY_SERIALUPPER),
+                                Me.RecData(OFFSET_CH_HISTORY_SERIALUPPER + 1),
+                                Me.RecData(OFFSET_CH_HISTORY_SERIALUPPER + 2),
+                                Me.RecData(OFFSET_CH_HISTORY_SERIALUPPER + 3),
+                                Me.RecData(OFFSET_CH_HISTORY_SERIALUPPER + 4)})
         Else
             Me.Serial = "XXXXX"
         End If
 
         ' Bytes 10-13 form the numeric suffix. All four 0xFF means no number.
-        If Me.RecData(10) = &HFF And
-           Me.RecData(11) = &HFF And
-           Me.RecData(12) = &HFF And
-           Me.RecData(13) = &HFF Then
+        If Me.RecData(OFFSET_CH_HISTORY_SERIAL) = &HFF And
+           Me.RecData(OFFSET_CH_HISTORY_SERIAL + 1) = &HFF And
+           Me.RecData(OFFSET_CH_HISTORY_SERIAL + 2) = &HFF And
+           Me.RecData(OFFSET_CH_HISTORY_SERIAL + 3) = &HFF Then
             Me.Serial += "-XXX"
         Else
             ' Little-endian, with byte 13 most significant. For example, bytes 10-13 = 2A 00
             ' 00 00 gives 42, shown as "-042". The value fits in Long without a sign problem.
-            Dim Number As Long = Me.RecData(13)
-            Number = (Number << 8) + Me.RecData(12)
-            Number = (Number << 8) + Me.RecData(11)
-            Number = (Number << 8) + Me.RecData(10)
+            Dim Number As Long = Me.RecData(OFFSET_CH_HISTORY_SERIAL + 3)
+            Number = (Number << 8) + Me.RecData(OFFSET_CH_HISTORY_SERIAL + 2)
+            Number = (Number << 8) + Me.RecData(OFFSET_CH_HISTORY_SERIAL + 1)
+            Number = (Number << 8) + Me.RecData(OFFSET_CH_HISTORY_SERIAL)
             Me.Serial = Me.Serial & "-" & Number.ToString("000")
         End If
 
@@ -265,7 +262,7 @@ Public Class FailRecordRC
 
         ' True only when exactly one of bits 5 and 6 is set. Both set or neither gives no
         ' code.
-        If (Me.RecData(Idx + 2) And &H60) = CH_ERRDETAIL_POINT Or
+        If (Me.RecData(Idx + 2) And &H60) = &H20 Or
                 (Me.RecData(Idx + 2) And &H60) = &H40 Then
             ' Mirrors OperationStatus: only a control value of 1 selects 010.
             If Me.RecData(Idx + OFFSET_CH_HISTORY_CONTROL) = 1 Then
