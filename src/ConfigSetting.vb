@@ -211,106 +211,106 @@ Public Class ConfigSetting
                         ' as missing. A value that does not start with digits reads as 0, not 255,
                         ' so it passes this check.
                         Setting_ShiftPose = GetPrivateProfileInt("KE-4XG", "ShiftPose", 255, ofd.FileName)
-                        If Setting_ShiftPose = 255 Then Return 2
+                        If Setting_ShiftPose = 255 Then Return RetCode.ErrFileRead
                         Setting_ShiftDirect = GetPrivateProfileInt("KE-4XG", "ShiftDirect", 255, ofd.FileName)
-                        If Setting_ShiftDirect = 255 Then Return 2
+                        If Setting_ShiftDirect = 255 Then Return RetCode.ErrFileRead
                         Setting_TReady = GetPrivateProfileInt("KE-4XG", "TReady", 255, ofd.FileName)
-                        If Setting_TReady = 255 Then Return 2
+                        If Setting_TReady = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingT = GetPrivateProfileInt("KE-4XG", "BackingT", 255, ofd.FileName)
-                        If Setting_BackingT = 255 Then Return 2
+                        If Setting_BackingT = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingT = GetPrivateProfileInt("KE-4XG", "OngoingT", 255, ofd.FileName)
-                        If Setting_OngoingT = 255 Then Return 2
+                        If Setting_OngoingT = 255 Then Return RetCode.ErrFileRead
                         Setting_TDirect = GetPrivateProfileInt("KE-4XG", "TDirect", 255, ofd.FileName)
-                        If Setting_TDirect = 255 Then Return 2
+                        If Setting_TDirect = 255 Then Return RetCode.ErrFileRead
                         Setting_Engine34 = GetPrivateProfileInt("KE-4XG", "Engine34", 255, ofd.FileName)
-                        If Setting_Engine34 = 255 Then Return 2
+                        If Setting_Engine34 = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingS = GetPrivateProfileInt("KE-4XG", "BackingS", 255, ofd.FileName)
-                        If Setting_BackingS = 255 Then Return 2
+                        If Setting_BackingS = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingSS = GetPrivateProfileInt("KE-4XG", "BackingSS", 255, ofd.FileName)
-                        If Setting_BackingSS = 255 Then Return 2
+                        If Setting_BackingSS = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingSS = GetPrivateProfileInt("KE-4XG", "OngoingSS", 255, ofd.FileName)
-                        If Setting_OngoingSS = 255 Then Return 2
+                        If Setting_OngoingSS = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingTS = GetPrivateProfileInt("KE-4XG", "OngoingTS", 255, ofd.FileName)
-                        If Setting_OngoingTS = 255 Then Return 2
+                        If Setting_OngoingTS = 255 Then Return RetCode.ErrFileRead
                     ElseIf SysCode = 6 Then
                         Setting_IVS = GetPrivateProfileInt("KE-5XG", "IVS", 255, ofd.FileName)
-                        If Setting_IVS = 255 Then Return 2
+                        If Setting_IVS = 255 Then Return RetCode.ErrFileRead
                         Setting_NeutralSignal = GetPrivateProfileInt("KE-5XG", "NeutralSignal", 255, ofd.FileName)
-                        If Setting_NeutralSignal = 255 Then Return 2
+                        If Setting_NeutralSignal = 255 Then Return RetCode.ErrFileRead
                         Setting_ShiftFeedback = GetPrivateProfileInt("KE-5XG", "ShiftFeedback", 255, ofd.FileName)
-                        If Setting_ShiftFeedback = 255 Then Return 2
+                        If Setting_ShiftFeedback = 255 Then Return RetCode.ErrFileRead
                         Setting_ShiftPose = GetPrivateProfileInt("KE-5XG", "ShiftPose", 255, ofd.FileName)
-                        If Setting_ShiftPose = 255 Then Return 2
+                        If Setting_ShiftPose = 255 Then Return RetCode.ErrFileRead
                         Setting_TReady = GetPrivateProfileInt("KE-5XG", "TReady", 255, ofd.FileName)
-                        If Setting_TReady = 255 Then Return 2
+                        If Setting_TReady = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingT = GetPrivateProfileInt("KE-5XG", "BackingT", 255, ofd.FileName)
-                        If Setting_BackingT = 255 Then Return 2
+                        If Setting_BackingT = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingT = GetPrivateProfileInt("KE-5XG", "OngoingT", 255, ofd.FileName)
-                        If Setting_OngoingT = 255 Then Return 2
+                        If Setting_OngoingT = 255 Then Return RetCode.ErrFileRead
                         Setting_Engine34 = GetPrivateProfileInt("KE-5XG", "Engine34", 255, ofd.FileName)
-                        If Setting_Engine34 = 255 Then Return 2
+                        If Setting_Engine34 = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingS = GetPrivateProfileInt("KE-5XG", "BackingS", 255, ofd.FileName)
-                        If Setting_BackingS = 255 Then Return 2
+                        If Setting_BackingS = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingVoltOut = GetPrivateProfileInt("KE-5XG", "OngoingVoltOut", 255, ofd.FileName)
-                        If Setting_OngoingVoltOut = 255 Then Return 2
+                        If Setting_OngoingVoltOut = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingPwmOut = GetPrivateProfileInt("KE-5XG", "OngoingPwmOut", 255, ofd.FileName)
-                        If Setting_OngoingPwmOut = 255 Then Return 2
+                        If Setting_OngoingPwmOut = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingAmpOut = GetPrivateProfileInt("KE-5XG", "OngoingAmpOut", 255, ofd.FileName)
-                        If Setting_OngoingAmpOut = 255 Then Return 2
+                        If Setting_OngoingAmpOut = 255 Then Return RetCode.ErrFileRead
                     ElseIf SysCode = 7 Then
                         Setting_ShiftPose = GetPrivateProfileInt("KE-6XG", "ShiftPose", 255, ofd.FileName)
-                        If Setting_ShiftPose = 255 Then Return 2
+                        If Setting_ShiftPose = 255 Then Return RetCode.ErrFileRead
                         Setting_ShiftDirect = GetPrivateProfileInt("KE-6XG", "ShiftDirect", 255, ofd.FileName)
-                        If Setting_ShiftDirect = 255 Then Return 2
+                        If Setting_ShiftDirect = 255 Then Return RetCode.ErrFileRead
                         Setting_TReady = GetPrivateProfileInt("KE-6XG", "TReady", 255, ofd.FileName)
-                        If Setting_TReady = 255 Then Return 2
+                        If Setting_TReady = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingT = GetPrivateProfileInt("KE-6XG", "BackingT", 255, ofd.FileName)
-                        If Setting_BackingT = 255 Then Return 2
+                        If Setting_BackingT = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingT = GetPrivateProfileInt("KE-6XG", "OngoingT", 255, ofd.FileName)
-                        If Setting_OngoingT = 255 Then Return 2
+                        If Setting_OngoingT = 255 Then Return RetCode.ErrFileRead
                         Setting_Engine34 = GetPrivateProfileInt("KE-6XG", "Engine34", 255, ofd.FileName)
-                        If Setting_Engine34 = 255 Then Return 2
+                        If Setting_Engine34 = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingS = GetPrivateProfileInt("KE-6XG", "BackingS", 255, ofd.FileName)
-                        If Setting_BackingS = 255 Then Return 2
+                        If Setting_BackingS = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingSS = GetPrivateProfileInt("KE-6XG", "BackingSS", 255, ofd.FileName)
-                        If Setting_BackingSS = 255 Then Return 2
+                        If Setting_BackingSS = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingSS = GetPrivateProfileInt("KE-6XG", "OngoingSS", 255, ofd.FileName)
-                        If Setting_OngoingSS = 255 Then Return 2
+                        If Setting_OngoingSS = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingVoltOut = GetPrivateProfileInt("KE-6XG", "OngoingVoltOut", 255, ofd.FileName)
-                        If Setting_OngoingVoltOut = 255 Then Return 2
+                        If Setting_OngoingVoltOut = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingPwmOut = GetPrivateProfileInt("KE-6XG", "OngoingPwmOut", 255, ofd.FileName)
-                        If Setting_OngoingPwmOut = 255 Then Return 2
+                        If Setting_OngoingPwmOut = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingAmpOut = GetPrivateProfileInt("KE-6XG", "OngoingAmpOut", 255, ofd.FileName)
-                        If Setting_OngoingAmpOut = 255 Then Return 2
+                        If Setting_OngoingAmpOut = 255 Then Return RetCode.ErrFileRead
                     ElseIf SysCode = 8 Then
                         Setting_NeutralSignal = GetPrivateProfileInt("KE-7XG", "NeutralSignal", 255, ofd.FileName)
-                        If Setting_NeutralSignal = 255 Then Return 2
+                        If Setting_NeutralSignal = 255 Then Return RetCode.ErrFileRead
                         Setting_ShiftFeedback = GetPrivateProfileInt("KE-7XG", "ShiftFeedback", 255, ofd.FileName)
-                        If Setting_ShiftFeedback = 255 Then Return 2
+                        If Setting_ShiftFeedback = 255 Then Return RetCode.ErrFileRead
                         Setting_ShiftPose = GetPrivateProfileInt("KE-7XG", "ShiftPose", 255, ofd.FileName)
-                        If Setting_ShiftPose = 255 Then Return 2
+                        If Setting_ShiftPose = 255 Then Return RetCode.ErrFileRead
                         Setting_TReady = GetPrivateProfileInt("KE-7XG", "TReady", 255, ofd.FileName)
-                        If Setting_TReady = 255 Then Return 2
+                        If Setting_TReady = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingT = GetPrivateProfileInt("KE-7XG", "BackingT", 255, ofd.FileName)
-                        If Setting_BackingT = 255 Then Return 2
+                        If Setting_BackingT = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingT = GetPrivateProfileInt("KE-7XG", "OngoingT", 255, ofd.FileName)
-                        If Setting_OngoingT = 255 Then Return 2
+                        If Setting_OngoingT = 255 Then Return RetCode.ErrFileRead
                         Setting_TDirect = GetPrivateProfileInt("KE-7XG", "TDirect", 255, ofd.FileName)
-                        If Setting_TDirect = 255 Then Return 2
+                        If Setting_TDirect = 255 Then Return RetCode.ErrFileRead
                         Setting_Engine34 = GetPrivateProfileInt("KE-7XG", "Engine34", 255, ofd.FileName)
-                        If Setting_Engine34 = 255 Then Return 2
+                        If Setting_Engine34 = 255 Then Return RetCode.ErrFileRead
                         Setting_BackingS = GetPrivateProfileInt("KE-7XG", "BackingS", 255, ofd.FileName)
-                        If Setting_BackingS = 255 Then Return 2
+                        If Setting_BackingS = 255 Then Return RetCode.ErrFileRead
                         Setting_OngoingTS = GetPrivateProfileInt("KE-7XG", "OngoingTS", 255, ofd.FileName)
-                        If Setting_OngoingTS = 255 Then Return 2
+                        If Setting_OngoingTS = 255 Then Return RetCode.ErrFileRead
                     Else
-                        ' 3 is returned only after the dialog has closed with OK, because SysCode
-                        ' is checked after the file is chosen.
-                        Return 3
+                        ' ErrSysCode is returned only after the dialog has closed with OK, because
+                        ' SysCode is checked after the file is chosen.
+                        Return RetCode.ErrSysCode
                     End If
                 Catch ex As Exception
                     My.Application.Log.WriteException(ex)
-                    Return 2
+                    Return RetCode.ErrFileRead
                 End Try
 
             ' Cancel maps to 1. Any other dialog result falls through to the final return of 0
@@ -320,7 +320,7 @@ Public Class ConfigSetting
 
         End Select
 
-        Return 0
+        Return RetCode.Normal
 
     End Function
     ''' <summary>
@@ -338,7 +338,7 @@ Public Class ConfigSetting
         sfd.InitialDirectory = My.Application.Info.DirectoryPath & If(Microsoft.VisualBasic.Right(My.Application.Info.DirectoryPath, 1) <> "\", "\", "") & "ConfigSettings"
         ' フィルタ
         sfd.Filter = My.Resources.LogMessages.T_FileFilter
-        ' f[tHgt@C
+        ' デフォルトファイル名
         Select Case SysCode
             ' The default file name depends on the model. An unknown SysCode returns 1 before the
             ' dialog opens.
@@ -366,7 +366,7 @@ Public Class ConfigSetting
                 Return 1
         End Select
 
-        ' ۑ_CAO\
+        ' 保存ダイアログを表示
         Select Case sfd.ShowDialog()
 
             ' The overwrite prompt of the dialog is the only confirmation before the existing file
@@ -378,7 +378,7 @@ Public Class ConfigSetting
                 ' the path built here, so the same file reached through a different spelling of the
                 ' path is not caught.
                 If sfd.FileName.Replace("/", "\") = (My.Application.Info.DirectoryPath() & If(Microsoft.VisualBasic.Right(My.Application.Info.DirectoryPath, 1) <> "\", "\", "") & "DALTEVANLogTool.ini").Replace("/", "\") Then
-                    Return 2
+                    Return RetCode.ErrFileWrite
                 End If
 
                 ' WritePrivateProfileString merges keys into an existing file. Deleting the file
@@ -389,7 +389,7 @@ Public Class ConfigSetting
                 End If
 
                 '----------------------------------------------
-                '@t@C@C@T
+                'ファイル書き込み
                 '----------------------------------------------
                 If SysCode = 5 Then
                     ' Each Integer is converted to its decimal text. Values written here are not
@@ -453,7 +453,7 @@ Public Class ConfigSetting
                 Return 1
         End Select
 
-        Return 0
+        Return RetCode.Normal
 
     End Function
     ''' <summary>
@@ -479,62 +479,62 @@ Public Class ConfigSetting
                 ' and SaveConfigSettings. Otherwise a file saved with the _insp name would fail
                 ' here.
                 Setting_ShiftPose = GetPrivateProfileInt("KE-6XG", "ShiftPose", 255, cffileName)
-                If Setting_ShiftPose = 255 Then Return 2
+                If Setting_ShiftPose = 255 Then Return RetCode.ErrFileRead
                 Setting_ShiftDirect = GetPrivateProfileInt("KE-6XG", "ShiftDirect", 255, cffileName)
-                If Setting_ShiftDirect = 255 Then Return 2
+                If Setting_ShiftDirect = 255 Then Return RetCode.ErrFileRead
                 Setting_TReady = GetPrivateProfileInt("KE-6XG", "TReady", 255, cffileName)
-                If Setting_TReady = 255 Then Return 2
+                If Setting_TReady = 255 Then Return RetCode.ErrFileRead
                 Setting_BackingT = GetPrivateProfileInt("KE-6XG", "BackingT", 255, cffileName)
-                If Setting_BackingT = 255 Then Return 2
+                If Setting_BackingT = 255 Then Return RetCode.ErrFileRead
                 Setting_OngoingT = GetPrivateProfileInt("KE-6XG", "OngoingT", 255, cffileName)
-                If Setting_OngoingT = 255 Then Return 2
+                If Setting_OngoingT = 255 Then Return RetCode.ErrFileRead
                 Setting_Engine34 = GetPrivateProfileInt("KE-6XG", "Engine34", 255, cffileName)
-                If Setting_Engine34 = 255 Then Return 2
+                If Setting_Engine34 = 255 Then Return RetCode.ErrFileRead
                 Setting_BackingS = GetPrivateProfileInt("KE-6XG", "BackingS", 255, cffileName)
-                If Setting_BackingS = 255 Then Return 2
+                If Setting_BackingS = 255 Then Return RetCode.ErrFileRead
                 Setting_BackingSS = GetPrivateProfileInt("KE-6XG", "BackingSS", 255, cffileName)
-                If Setting_BackingSS = 255 Then Return 2
+                If Setting_BackingSS = 255 Then Return RetCode.ErrFileRead
                 Setting_OngoingSS = GetPrivateProfileInt("KE-6XG", "OngoingSS", 255, cffileName)
-                If Setting_OngoingSS = 255 Then Return 2
+                If Setting_OngoingSS = 255 Then Return RetCode.ErrFileRead
                 Setting_OngoingVoltOut = GetPrivateProfileInt("KE-6XG", "OngoingVoltOut", 255, cffileName)
-                If Setting_OngoingVoltOut = 255 Then Return 2
+                If Setting_OngoingVoltOut = 255 Then Return RetCode.ErrFileRead
                 Setting_OngoingPwmOut = GetPrivateProfileInt("KE-6XG", "OngoingPwmOut", 255, cffileName)
-                If Setting_OngoingPwmOut = 255 Then Return 2
+                If Setting_OngoingPwmOut = 255 Then Return RetCode.ErrFileRead
                 Setting_OngoingAmpOut = GetPrivateProfileInt("KE-6XG", "OngoingAmpOut", 255, cffileName)
-                If Setting_OngoingAmpOut = 255 Then Return 2
+                If Setting_OngoingAmpOut = 255 Then Return RetCode.ErrFileRead
             ElseIf SysCode = 8 Then
                 cffileName = My.Application.Info.DirectoryPath & If(Microsoft.VisualBasic.Right(My.Application.Info.DirectoryPath, 1) <> "\", "\", "") & "ConfigSettings\" & "ConfigData_KE-7XG_insp.ini"
                 ' The key list must stay the same as the SysCode 8 branches of LoadConfigSettings
                 ' and SaveConfigSettings.
                 Setting_NeutralSignal = GetPrivateProfileInt("KE-7XG", "NeutralSignal", 255, cffileName)
-                If Setting_NeutralSignal = 255 Then Return 2
+                If Setting_NeutralSignal = 255 Then Return RetCode.ErrFileRead
                 Setting_ShiftFeedback = GetPrivateProfileInt("KE-7XG", "ShiftFeedback", 255, cffileName)
-                If Setting_ShiftFeedback = 255 Then Return 2
+                If Setting_ShiftFeedback = 255 Then Return RetCode.ErrFileRead
                 Setting_ShiftPose = GetPrivateProfileInt("KE-7XG", "ShiftPose", 255, cffileName)
-                If Setting_ShiftPose = 255 Then Return 2
+                If Setting_ShiftPose = 255 Then Return RetCode.ErrFileRead
                 Setting_TReady = GetPrivateProfileInt("KE-7XG", "TReady", 255, cffileName)
-                If Setting_TReady = 255 Then Return 2
+                If Setting_TReady = 255 Then Return RetCode.ErrFileRead
                 Setting_BackingT = GetPrivateProfileInt("KE-7XG", "BackingT", 255, cffileName)
-                If Setting_BackingT = 255 Then Return 2
+                If Setting_BackingT = 255 Then Return RetCode.ErrFileRead
                 Setting_OngoingT = GetPrivateProfileInt("KE-7XG", "OngoingT", 255, cffileName)
-                If Setting_OngoingT = 255 Then Return 2
+                If Setting_OngoingT = 255 Then Return RetCode.ErrFileRead
                 Setting_TDirect = GetPrivateProfileInt("KE-7XG", "TDirect", 255, cffileName)
-                If Setting_TDirect = 255 Then Return 2
+                If Setting_TDirect = 255 Then Return RetCode.ErrFileRead
                 Setting_Engine34 = GetPrivateProfileInt("KE-7XG", "Engine34", 255, cffileName)
-                If Setting_Engine34 = 255 Then Return 2
+                If Setting_Engine34 = 255 Then Return RetCode.ErrFileRead
                 Setting_BackingS = GetPrivateProfileInt("KE-7XG", "BackingS", 255, cffileName)
-                If Setting_BackingS = 255 Then Return 2
+                If Setting_BackingS = 255 Then Return RetCode.ErrFileRead
                 Setting_OngoingTS = GetPrivateProfileInt("KE-7XG", "OngoingTS", 255, cffileName)
-                If Setting_OngoingTS = 255 Then Return 2
+                If Setting_OngoingTS = 255 Then Return RetCode.ErrFileRead
             Else
                 Return 1
             End If
         Catch ex As Exception
             My.Application.Log.WriteException(ex)
-            Return 2
+            Return RetCode.ErrFileRead
 
         End Try
-        Return 0
+        Return RetCode.Normal
 
     End Function
 End Class

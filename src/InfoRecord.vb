@@ -96,7 +96,7 @@ Public Class InfoRecord : Implements ICommand
         ' While a setting is being written, only the result byte is kept. It is at offset 4 when
         ' byte 0 is F6, F8 or FB, otherwise at offset 3.
         If SettingFlag = True Then
-            If Data(0) = &HF6 Or Data(0) = &HF8 Or Data(0) = &HFB Then
+            If Data(0) = CollectControl.RES_SETVAR Or Data(0) = CollectControl.RES_USERINI Or Data(0) = CollectControl.RES_SYSSET Then
                 SettingResults = Data(4)
             Else
                 SettingResults = Data(3)
@@ -104,7 +104,7 @@ Public Class InfoRecord : Implements ICommand
             Exit Sub
         End If
 
-        If Data(0) = &HF7 Then
+        If Data(0) = CollectControl.RES_SETINF Then
             ' Byte 3 of 7 means five operate bytes followed by five memory bytes from offset 4;
             ' otherwise three of each.
             If Data(3) = 7 Then
@@ -134,7 +134,7 @@ Public Class InfoRecord : Implements ICommand
             End If
         Else
             Me.InformationType = Data(3)
-            If Data(3) = 1 Then
+            If Data(3) = CollectControl.INF_TIME Then
                 ' Little-endian 32-bit value in bytes 4 to 7, byte 7 most significant. For
                 ' example, 10 27 00 00 gives &H2710 = 10000.
                 UsageTime = Data(7)
@@ -145,7 +145,7 @@ Public Class InfoRecord : Implements ICommand
                 OperationTime = (OperationTime << 8) + Data(10)
                 OperationTime = (OperationTime << 8) + Data(9)
                 OperationTime = (OperationTime << 8) + Data(8)
-            ElseIf Data(3) = 2 Then
+            ElseIf Data(3) = CollectControl.INF_DIPSW Then
                 _OperateConfig = New Dictionary(Of Integer, Byte)
                 _OperateConfig.Add(0, Data(4))
                 _OperateConfig.Add(1, Data(5))
@@ -157,7 +157,7 @@ Public Class InfoRecord : Implements ICommand
                 _MemoryConfig.Add(1, Data(9))
                 _MemoryConfig.Add(2, Data(10))
                 _MemoryConfig.Add(3, Data(11))
-            ElseIf Data(3) = 5 Then
+            ElseIf Data(3) = CollectControl.INF_CONNECTED Then
                 ' Types other than 1, 2 and 5 only update InformationType.
                 ConnectedNode = Data(4)
             End If
@@ -178,34 +178,34 @@ Public Class InfoRecord : Implements ICommand
                 Data(Pos + 1) = _MemoryConfig(1)
                 Data(Pos + 2) = _MemoryConfig(2)
                 Data(Pos + 3) = _MemoryConfig(3)
-                Return 4
+                Return CollectControl.REQ_SET_LEN
             ElseIf ModuleCommon.SysCode = 7 Then
                 Data(Pos) = _MemoryConfig(0)
                 Data(Pos + 1) = _MemoryConfig(1)
                 Data(Pos + 2) = _MemoryConfig(2)
                 Data(Pos + 3) = _MemoryConfig(3)
                 Data(Pos + 4) = _MemoryConfig(4)
-                Return 6
+                Return CollectControl.REQ_SETVAR6_LEN
             ElseIf ModuleCommon.SysCode = 8 Then
                 Data(Pos) = _MemoryConfig(0)
                 Data(Pos + 1) = _MemoryConfig(1)
                 Data(Pos + 2) = _MemoryConfig(2)
-                Return 4
+                Return CollectControl.REQ_SETVAR7_LEN
             End If
         ElseIf ExecProcess = CollectControl.Process.Serial Then
-            Dim dt() As Byte
+            Dim SerialBytes() As Byte
             ' The result is exactly 16 bytes: shorter serials are zero-padded and longer ones
             ' truncated, which can split a double-byte character. Data needs room up to Pos + 15.
-            dt = System.Text.Encoding.GetEncoding("shift_jis").GetBytes(SerialCode)
+            SerialBytes = System.Text.Encoding.GetEncoding("shift_jis").GetBytes(SerialCode)
             Dim i As Integer
-            For i = 0 To 15
-                If i < dt.Length Then
-                    Data(Pos + i) = dt(i)
+            For i = 0 To CollectControl.REQ_SER_LEN - 1
+                If i < SerialBytes.Length Then
+                    Data(Pos + i) = SerialBytes(i)
                 Else
                     Data(Pos + i) = &H0
                 End If
             Next
-            Return 16
+            Return CollectControl.REQ_SER_LEN
         End If
     End Function
 End Class
