@@ -144,12 +144,12 @@ Public Class FailRecords
     Public ReadOnly Property TotalCount(Optional Flag As Boolean = False) As Integer
         Get
             Dim result As Integer = 0
-            For Each record In _Records.Values
-                result += record.Count
+            For Each nodeRecords In _Records.Values
+                result += nodeRecords.Count
             Next
             If (Flag) Then
-                For Each chRecord In _CHRecords.Values
-                    result += chRecord.Count
+                For Each nodeRecords In _CHRecords.Values
+                    result += nodeRecords.Count
                 Next
             End If
             Return result
@@ -187,35 +187,35 @@ Public Class FailRecords
     Public Property CollectTime As DateTime
     Public Property OutputTime As DateTime
     ''' <summary>
-    ''' Type is a node number. ACT nodes get an extra "type" column with the actuator name, while
-    ''' channel nodes get three columns. Every early return still yields the columns.
+    ''' ACT nodes get an extra "type" column with the actuator name, while channel nodes get three
+    ''' columns. Every early return still yields the columns.
     ''' </summary>
-    Public ReadOnly Property ListTable(Optional Type As Integer = 0) As DataTable
+    Public ReadOnly Property ListTable(Optional Node As Integer = 0) As DataTable
         Get
             Dim result As New DataTable
-            If (_CUNodes.Contains(Type)) Then
+            If (_CUNodes.Contains(Node)) Then
                 result.Columns.Add("key")
                 result.Columns.Add("time")
                 result.Columns.Add("code")
                 result.Columns.Add("type")
                 If (IsNothing(_SelectedRecords)) Then
                     Return result
-                ElseIf Not (_SelectedRecords.ContainsKey(Type)) Then
+                ElseIf Not (_SelectedRecords.ContainsKey(Node)) Then
                     Return result
-                ElseIf (IsNothing(_SelectedRecords(Type))) Then
+                ElseIf (IsNothing(_SelectedRecords(Node))) Then
                     Return result
-                ElseIf (_SelectedRecords(Type).Count = 0) Then
+                ElseIf (_SelectedRecords(Node).Count = 0) Then
                     Return result
                 End If
-                If (_Records.ContainsKey(Type)) Then
-                    For Each item In _SelectedRecords(Type)
+                If (_Records.ContainsKey(Node)) Then
+                    For Each item In _SelectedRecords(Node)
                         Dim row As DataRow
                         row = result.NewRow
                         row("key") = item.Key
                         row("time") = FailRecord.IntervalString(item.Value.UsageTime, True)
                         ' The entry's default property is given the following record, which is
                         ' Nothing for the last one.
-                        row("code") = item.Value(PreRecordACT(Type, item.Key))
+                        row("code") = item.Value(PreRecordACT(Node, item.Key))
                         row("type") = AppInfo.SAName(CType(item.Value, FailRecordACT).NodeSA)
                         result.Rows.Add(row)
                     Next
@@ -224,17 +224,17 @@ Public Class FailRecords
                 result.Columns.Add("key")
                 result.Columns.Add("time")
                 result.Columns.Add("code")
-                If (Not _CHRecords.ContainsKey(Type)) Then
+                If (Not _CHRecords.ContainsKey(Node)) Then
                     Return result
-                ElseIf (_CHRecords(Type).Count = 0) Then
+                ElseIf (_CHRecords(Node).Count = 0) Then
                     Return result
                 End If
-                For Each item In _CHRecords(Type)
+                For Each item In _CHRecords(Node)
                     Dim row As DataRow
                     row = result.NewRow
                     row("key") = item.Key
                     row("time") = FailRecord.IntervalString(item.Value.UsageTime, True)
-                    row("code") = item.Value(PreRecordRC(Type, item.Key))
+                    row("code") = item.Value(PreRecordRC(Node, item.Key))
                     result.Rows.Add(row)
                 Next
             End If
@@ -417,25 +417,25 @@ Public Class FailRecords
             Return rec.ContentsTable(Me.SystemCode)
         End Get
     End Property
-    Private ReadOnly Property PreRecordACT(Type As Integer, Key As Integer) As FailRecord
+    Private ReadOnly Property PreRecordACT(Node As Integer, Key As Integer) As FailRecord
         Get
             Dim result As FailRecord = Nothing
             ' Each entry is compared with the one at the next position in the full node list, not
             ' the filtered list. With keys 1, 2, 3, the row for key 1 gets record 2 and key 3 gets
             ' Nothing.
-            Dim pos As Integer = _Records(Type).IndexOfKey(Key)
-            If (_Records(Type).Count > pos + 1) Then
-                result = _Records(Type).Values(pos + 1)
+            Dim pos As Integer = _Records(Node).IndexOfKey(Key)
+            If (_Records(Node).Count > pos + 1) Then
+                result = _Records(Node).Values(pos + 1)
             End If
             Return result
         End Get
     End Property
-    Private ReadOnly Property PreRecordRC(Type As Integer, Key As Integer) As FailRecord
+    Private ReadOnly Property PreRecordRC(Node As Integer, Key As Integer) As FailRecord
         Get
             Dim result As FailRecord = Nothing
-            Dim pos As Integer = _CHRecords(Type).IndexOfKey(Key)
-            If (_CHRecords(Type).Count > pos + 1) Then
-                result = _CHRecords(Type).Values(pos + 1)
+            Dim pos As Integer = _CHRecords(Node).IndexOfKey(Key)
+            If (_CHRecords(Node).Count > pos + 1) Then
+                result = _CHRecords(Node).Values(pos + 1)
             End If
             Return result
         End Get
@@ -463,9 +463,9 @@ Public Class FailRecords
         Me.CurrentNode = 0
         ' The part of the file name before the first "_" picks the system code. With no match
         ' SystemCode stays 0 and IsNew returns True; if several match, the last one wins.
-        Dim fileInfo = System.IO.Path.GetFileNameWithoutExtension(PathName).Split("_"c)
+        Dim nameParts = System.IO.Path.GetFileNameWithoutExtension(PathName).Split("_"c)
         For Each key In AppInfo.Systems.Keys
-            If (AppInfo.Systems(key).Item1 = fileInfo(0)) Then
+            If (AppInfo.Systems(key).Item1 = nameParts(0)) Then
                 Me.SystemCode = key
             End If
         Next

@@ -92,7 +92,7 @@ Public Class FormLog
         Dim Info As New InfoRecord
         Using ProcessDialog As New DialogProgress
             ProcessDialog.ExecProcess = CollectControl.Process.Information
-            ProcessDialog.ExecInformation = 5
+            ProcessDialog.ExecInformation = CollectControl.INF_CONNECTED
             ProcessDialog.Results = New InfoRecord
             If ProcessDialog.ShowDialog() = DialogResult.OK Then
                 Info = ProcessDialog.Results
@@ -400,11 +400,11 @@ Public Class FormLog
                             ' bytes ends the loop at end of file.
                             While True
                                 ' The buffer is 256 bytes, so RowSize must never exceed 256.
-                                Dim Raws As Byte() = New Byte(255) {}
-                                Dim Length As Integer = fs.Read(Raws, 0, 7)
+                                Dim Raws As Byte() = New Byte(FailRecord.COM_SIZE - 1) {}
+                                Dim Length As Integer = fs.Read(Raws, 0, FailRecord.DAT_INDEX)
                                 If Length = 0 Then Exit While
                                 Length = FailRecord.RowSize(Raws(0))
-                                fs.Read(Raws, 7, Length - 7)
+                                fs.Read(Raws, FailRecord.DAT_INDEX, Length - FailRecord.DAT_INDEX)
                                 Results.Add(Raws, Length)
                             End While
                         End Using
@@ -426,7 +426,7 @@ Public Class FormLog
                     ProcessDialog.ExecProcess = CollectControl.Process.Information
                     ' Information is fetched again for the usage time. If the dialog is not OK,
                     ' Info stays a blank InfoRecord and the reports still get written.
-                    ProcessDialog.ExecInformation = 1
+                    ProcessDialog.ExecInformation = CollectControl.INF_TIME
                     ProcessDialog.Results = New InfoRecord
                     If ProcessDialog.ShowDialog() = DialogResult.OK Then
                         Info = ProcessDialog.Results
@@ -463,8 +463,8 @@ Public Class FormLog
                             System.IO.FileMode.Create, System.IO.FileAccess.Write)
                                 ' Write order is unit nodes 0, 5, 6, 7, then channels 1 to 4. The
                                 ' debug loader in this method reads records back in file order.
-                                For Each SALine As Integer In New Integer() {0, 5, 6, 7}
-                                    For Each Raw In Results(SALine)
+                                For Each UnitNode As Integer In New Integer() {0, 5, 6, 7}
+                                    For Each Raw In Results(UnitNode)
                                         fs.Write(Raw.Value.Raws, 0, Raw.Value.RowSize)
                                     Next
                                 Next
@@ -526,87 +526,87 @@ Public Class FormLog
                                     .Column(cell + 2).Width = 10 ' Date
                                 Next
 
-                                Dim range As IXLRange = .Range("A1:D1")
-                                range.Merge()
-                                range.Value = "Alarm Log"
-                                range.Style.Font.FontSize = 24
-                                Dim range2 As IXLRange = .Range("A3:D3")
-                                range2.Merge()
-                                range2.Value = My.Resources.LogMessages.T_Time
-                                Dim range3 As IXLRange = .Range("E3:G3")
-                                range3.Merge()
-                                range3.Value = FailRecord.IntervalString(Info.UsageTime)
+                                Dim titleRange As IXLRange = .Range("A1:D1")
+                                titleRange.Merge()
+                                titleRange.Value = "Alarm Log"
+                                titleRange.Style.Font.FontSize = 24
+                                Dim timeLabelRange As IXLRange = .Range("A3:D3")
+                                timeLabelRange.Merge()
+                                timeLabelRange.Value = My.Resources.LogMessages.T_Time
+                                Dim usageTimeRange As IXLRange = .Range("E3:G3")
+                                usageTimeRange.Merge()
+                                usageTimeRange.Value = FailRecord.IntervalString(Info.UsageTime)
                                 ' ACT blocks fill columns 2 to 16 in steps of 4, and RC blocks
                                 ' start at 18. The layout therefore holds at most four ACT blocks
                                 ' before they run into the RC columns.
-                                Dim columnofss As Integer = 2
+                                Dim columnOffset As Integer = 2
                                 Dim CurrentLine As Integer = 6
                                 For Each node As KeyValuePair(Of Integer, Tuple(Of String, String, Integer)) In ModuleCommon.AppInfo.NodeTypes
                                     If node.Value.Item1 = "ACT" Then
-                                        Dim range4 As IXLRange = .Range(5, columnofss, 5, columnofss + 2)
-                                        range4.Merge()
-                                        range4.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
-                                        range4.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
-                                        range4.Value = node.Value.Item2
+                                        Dim nodeHeaderRange As IXLRange = .Range(5, columnOffset, 5, columnOffset + 2)
+                                        nodeHeaderRange.Merge()
+                                        nodeHeaderRange.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
+                                        nodeHeaderRange.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
+                                        nodeHeaderRange.Value = node.Value.Item2
                                         CurrentLine = 6
                                         For Each alarm In ListRecords.ListTable(node.Key).Rows
                                             ' "@" is Excel's text format, so time and code are
                                             ' kept as written.
-                                            .Cell(CurrentLine, columnofss + 0).Style.NumberFormat.Format = "@"
-                                            .Cell(CurrentLine, columnofss + 0).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
-                                            .Cell(CurrentLine, columnofss + 0).Value = alarm("time")
-                                            .Cell(CurrentLine, columnofss + 1).Style.NumberFormat.Format = "@"
-                                            .Cell(CurrentLine, columnofss + 1).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
-                                            .Cell(CurrentLine, columnofss + 1).Value = alarm("code")
-                                            .Cell(CurrentLine, columnofss + 2).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
-                                            .Cell(CurrentLine, columnofss + 2).Value = alarm("type")
+                                            .Cell(CurrentLine, columnOffset + 0).Style.NumberFormat.Format = "@"
+                                            .Cell(CurrentLine, columnOffset + 0).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
+                                            .Cell(CurrentLine, columnOffset + 0).Value = alarm("time")
+                                            .Cell(CurrentLine, columnOffset + 1).Style.NumberFormat.Format = "@"
+                                            .Cell(CurrentLine, columnOffset + 1).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
+                                            .Cell(CurrentLine, columnOffset + 1).Value = alarm("code")
+                                            .Cell(CurrentLine, columnOffset + 2).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
+                                            .Cell(CurrentLine, columnOffset + 2).Value = alarm("type")
                                             CurrentLine += 1
                                         Next
                                         ' CurrentLine is still 6 when the node has no rows, so
                                         ' borders are drawn only around at least one row.
                                         If CurrentLine > 6 Then
-                                            Dim range5 As IXLRange = .Range(6, columnofss, CurrentLine - 1, columnofss + 2)
-                                            range5.Style.Border.InsideBorder = XLBorderStyleValues.Thin
-                                            range5.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
+                                            Dim alarmRange As IXLRange = .Range(6, columnOffset, CurrentLine - 1, columnOffset + 2)
+                                            alarmRange.Style.Border.InsideBorder = XLBorderStyleValues.Thin
+                                            alarmRange.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
                                         End If
-                                        columnofss += 4
+                                        columnOffset += 4
                                     End If
                                 Next
-                                columnofss = 18
+                                columnOffset = 18
                                 For Each node As KeyValuePair(Of Integer, Tuple(Of String, String, Integer)) In ModuleCommon.AppInfo.NodeTypes
                                     If node.Value.Item1 = "RC" Then
-                                        Dim range4 As IXLRange = .Range(5, columnofss, 5, columnofss + 1)
-                                        range4.Merge()
-                                        range4.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
-                                        range4.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
-                                        range4.Value = node.Value.Item2
+                                        Dim nodeHeaderRange As IXLRange = .Range(5, columnOffset, 5, columnOffset + 1)
+                                        nodeHeaderRange.Merge()
+                                        nodeHeaderRange.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
+                                        nodeHeaderRange.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
+                                        nodeHeaderRange.Value = node.Value.Item2
                                         CurrentLine = 6
                                         For Each alarm In ListRecords.ListTable(node.Key).Rows
-                                            .Cell(CurrentLine, columnofss + 0).Style.NumberFormat.Format = "@"
-                                            .Cell(CurrentLine, columnofss + 0).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
-                                            .Cell(CurrentLine, columnofss + 0).Value = alarm("time")
-                                            .Cell(CurrentLine, columnofss + 1).Style.NumberFormat.Format = "@"
-                                            .Cell(CurrentLine, columnofss + 1).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
-                                            .Cell(CurrentLine, columnofss + 1).Value = alarm("code")
+                                            .Cell(CurrentLine, columnOffset + 0).Style.NumberFormat.Format = "@"
+                                            .Cell(CurrentLine, columnOffset + 0).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
+                                            .Cell(CurrentLine, columnOffset + 0).Value = alarm("time")
+                                            .Cell(CurrentLine, columnOffset + 1).Style.NumberFormat.Format = "@"
+                                            .Cell(CurrentLine, columnOffset + 1).Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
+                                            .Cell(CurrentLine, columnOffset + 1).Value = alarm("code")
                                             CurrentLine += 1
                                         Next
                                         If CurrentLine > 6 Then
-                                            Dim range5 As IXLRange = .Range(6, columnofss, CurrentLine - 1, columnofss + 1)
-                                            range5.Style.Border.InsideBorder = XLBorderStyleValues.Thin
-                                            range5.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
+                                            Dim alarmRange As IXLRange = .Range(6, columnOffset, CurrentLine - 1, columnOffset + 1)
+                                            alarmRange.Style.Border.InsideBorder = XLBorderStyleValues.Thin
+                                            alarmRange.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
                                         End If
-                                        columnofss += 3
+                                        columnOffset += 3
                                     End If
                                 Next
-                                ' After the RC loop, columnofss is 18 plus 3 per RC node, so this
+                                ' After the RC loop, columnOffset is 18 plus 3 per RC node, so this
                                 ' targets the data columns of the last RC block. For example, two
-                                ' RC nodes give columnofss 24 and columns 21 to 22. With no RC
+                                ' RC nodes give columnOffset 24 and columns 21 to 22. With no RC
                                 ' nodes it lands on columns 15 to 16.
-                                Dim range6 As IXLRange = .Range(1, columnofss - 3, 1, columnofss - 2)
-                                range6.Merge()
-                                range6.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
-                                range6.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
-                                range6.Value = ListRecords.OutputTime.ToString("yyyy/MM/dd HH:mm:ss")
+                                Dim outputTimeRange As IXLRange = .Range(1, columnOffset - 3, 1, columnOffset - 2)
+                                outputTimeRange.Merge()
+                                outputTimeRange.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
+                                outputTimeRange.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
+                                outputTimeRange.Value = ListRecords.OutputTime.ToString("yyyy/MM/dd HH:mm:ss")
                             End With
                             ListRecords.SelectedNode = -1
                             For Each SystemNode In ModuleCommon.AppInfo.NodeTypes.Keys

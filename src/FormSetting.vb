@@ -150,11 +150,11 @@ Public Class FormSetting
             ButtonUserInit.Visible = False
         End If
 
-        ' The first read uses the Information process with ExecInformation 2. FormExec_FormClosed
+        ' The first read uses the Information process with INF_DIPSW. FormExec_FormClosed
         ' starts the same read after each write, so the two places must stay alike.
         DevInf.Records = New InfoRecord
         DevInf.ExecProcess = CollectControl.Process.Information
-        DevInf.ExecInformation = 2
+        DevInf.ExecInformation = CollectControl.INF_DIPSW
 
         ' No progress dialog is shown for this read. ButtonEnable(False) above keeps the screen
         ' locked until DevInf_Completed or DevInf_Failed runs.
@@ -526,7 +526,7 @@ Public Class FormSetting
             ' This is the same Information read as in FormSetting_Load, with a fresh InfoRecord.
             ' The table then shows what the controller holds after the write.
             DevInf.ExecProcess = CollectControl.Process.Information
-            DevInf.ExecInformation = 2
+            DevInf.ExecInformation = CollectControl.INF_DIPSW
 
             '通信開始
             ExecFlag = DevInf.ExecStart(Me)
@@ -725,7 +725,7 @@ Public Class FormSetting
             ' TimerWait_Tick calls Complete when it fires, because ExecFlag is cleared at the end
             ' of this handler.
             If WaitFlag = True Then
-                FormExec.Complete(Results.SettingResults, 0)
+                FormExec.Complete(Results.SettingResults, TYPE_DIPSW)
             End If
 
         End If
@@ -796,7 +796,7 @@ Public Class FormSetting
             ' and the result is shown now. Otherwise DevInf_Completed finds WaitFlag True and
             ' shows it. Either way the progress dialog stays open for at least the 1000 ms timer
             ' interval.
-            FormExec.Complete(Results.SettingResults, 0)
+            FormExec.Complete(Results.SettingResults, TYPE_DIPSW)
         End If
 
     End Sub
@@ -955,15 +955,15 @@ Public Class FormSetting
     '	備考	:
     ' *********************************************************************************
     Private Sub ButtonLoad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonLoad.Click
-        Dim bRet As Integer
+        Dim Ret As Integer
         Dim dtOP As DataTable
         Dim dtMem As DataTable
 
         '設定値を呼び込む
-        bRet = SettingInfo.LoadConfigSettings()
+        Ret = SettingInfo.LoadConfigSettings()
         ' Loaded values change only the local MemoryConfig and the table. Nothing reaches the
         ' controller until ButtonWrite_Click sends it.
-        If RetCode.Normal = bRet Then
+        If RetCode.Normal = Ret Then
 
             If SysCode = 5 Then
                 Me.Results.MemoryConfig = LogTools.SetConfig(Me.Results.MemoryConfig, LogTools.ConfigType_4XG.ShiftPose, SettingInfo.Setting_ShiftPose)
@@ -1038,7 +1038,7 @@ Public Class FormSetting
             ButtonWrite.Enabled = True
             ButtonWrite.BackColor = System.Drawing.Color.Gold
 
-        ElseIf RetCode.ErrFileRead = bRet Then
+        ElseIf RetCode.ErrFileRead = Ret Then
             ' Return codes other than Normal, ErrFileRead and ErrSysCode end the handler without a
             ' message.
             Using MessageForm As New DialogMessage
@@ -1051,7 +1051,7 @@ Public Class FormSetting
                 MessageForm.ShowDialog()
             End Using
 
-        ElseIf RetCode.ErrSysCode = bRet Then
+        ElseIf RetCode.ErrSysCode = Ret Then
             Using MessageForm As New DialogMessage
                 MessageForm.Text = My.Resources.LogMessages.T_Error
                 MessageForm.TextBox1.Text = My.Resources.LogMessages.T_SystemCodeError
@@ -1073,7 +1073,7 @@ Public Class FormSetting
     ' *********************************************************************************
     Private Sub ButtonSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonSave.Click
         Dim dt As DataTable
-        Dim bRet As Integer
+        Dim Ret As Integer
 
         'データ取得
         dt = LogTools.AnalizeConfig(Me.Results.MemoryConfig)
@@ -1141,10 +1141,10 @@ Public Class FormSetting
         End If
 
         'データ保存
-        bRet = SettingInfo.SaveConfigSettings()
+        Ret = SettingInfo.SaveConfigSettings()
 
         ' Only a file write failure is reported. Any other result ends silently.
-        If bRet = RetCode.ErrFileWrite Then
+        If Ret = RetCode.ErrFileWrite Then
             'ファイル書き込み失敗
             Using MessageForm As New DialogMessage
                 MessageForm.Text = My.Resources.LogMessages.T_Error
@@ -1383,7 +1383,7 @@ Public Class FormSetting
     ''' DevInf_Completed calls DevInf.OnSelSys when the system code is not 5 to 8. This handler then
     ''' opens the same selection dialog as ButtonSystemSelect.
     ''' </summary>
-    Private Sub mclsSelSysEvt_SelSysEvent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DevInf.SelSys
+    Private Sub DevInf_SelSys(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DevInf.SelSys
         SelectSystem()
     End Sub
 
