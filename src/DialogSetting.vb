@@ -26,7 +26,7 @@ Public Class DialogSetting
         Me.InitializeFlag = True
     End Sub
 
-    Private Sub ButtonClose_Click(sender As Object, e As EventArgs) Handles ButtonSetting.Click
+    Private Sub ButtonSetting_Click(sender As Object, e As EventArgs) Handles ButtonSetting.Click
         Using frm As New DialogMessage
             frm.Text = My.Application.Info.Title
             frm.TextBox1.Text = My.Resources.LogMessages.UpdateCheck
